@@ -1,0 +1,556 @@
+Imports Microsoft.Office.Interop
+Imports System.IO.File
+Imports System.Text.RegularExpressions
+
+Partial Public Class Form1
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' The nine counts read by fs. er divides every per-match figure.
+    ''' </summary>
+    Private er As Integer
+    Private es As Integer
+    Private et As Integer
+    Private eu As Integer
+    Private ev As Integer
+    Private ew As Integer
+    Private ex As Integer
+    Private ey As Integer
+    Private ez As Integer
+    Private fa As Integer
+    ''' <summary>
+    ''' Rows built by fr and shown in DataGridView1; gv clears it.
+    ''' </summary>
+    Private fc As DataTable
+    ''' <summary>
+    ''' fu and fv clear one of these flags and set the next as counts grow. gv and the completion
+    ''' branch in fv clear them all.
+    ''' </summary>
+    Private fd As Boolean
+    Private fe As Boolean
+    Private ff As Boolean
+    Private fg As Boolean
+    Private fh As Boolean
+    Private fi As Boolean
+    Private fj As Boolean
+    Private fk As Boolean
+    Private fl As Boolean
+    Private fm As Boolean
+    Private fn As Boolean
+    Private fo As Integer
+    ''' <summary>
+    ''' When True, gv keeps the fetched records and only reports that they are done.
+    ''' </summary>
+    Private fp As Boolean
+
+    Private Sub fs(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            ' Disabled first, and nothing below re-enables it, even when the method ends in the
+            ' Catch.
+            Me.Button1.Enabled = False
+            Dim rate1, rate2, rate3, rate4, rate5, rate6, rate7 As Double
+            Dim difficultyLevel As String = "中"
+            Dim winLevel As String = "中"
+            Dim tactic As String = "无"
+            Dim rank As String = ""
+            Dim maxRate As Integer
+            Dim difficulty, winRate As Double
+            ' CInt throws on empty or non-numeric text and rounds fractions. Any failure here
+            ' skips the rest through the Catch.
+            er = CInt(Me.TextBox2.Text)
+            es = CInt(Me.TextBox1.Text)
+            et = CInt(Me.TextBox3.Text)
+            eu = CInt(Me.TextBox4.Text)
+            ev = CInt(Me.TextBox5.Text)
+            ew = CInt(Me.TextBox6.Text)
+            ex = CInt(Me.TextBox7.Text)
+            ey = CInt(Me.TextBox8.Text)
+            ez = CInt(Me.TextBox320.Text)
+            ' An empty box counts as 0 and ranks "初级炮". Non-numeric text, such as the "系统已统计！"
+            ' that ft writes here, makes CInt throw, and the Catch ends the method before any
+            ' summary is written.
+            If Me.txtzhanlingzhi.Text = String.Empty Then
+                fa = 0
+            Else
+                fa = CInt(Me.txtzhanlingzhi.Text)
+            End If
+            ' This is only a warning; the calculation still runs.
+            If er < 30 Then
+                MsgBox("少于30把对战数据统计不能完全反应英雄实力！")
+            End If
+            ' Weighted per-match score. For example, er=30, es=5, et to ex at 2 each, ey=3 and
+            ' ez=4 give (15+10+6+2)/30 = 1.1, which is "困难". The division is floating point, so an
+            ' er of 0 gives Infinity or NaN here, not an exception.
+            difficulty = (es * 3 + et + eu + ev + ew + ex + ey * 2 + ez * 0.5) / er
+            ' With the same numbers, (5+3)/30*100 = 26.667, which is "较强".
+            winRate = (es + ey) / er * 100
+            ' Shares of the seven counts. ez is left out, so the seven shares add up to 1. If all
+            ' seven counts are 0, every share is NaN.
+            rate1 = es / (es + et + eu + ev + ew + ex + ey)
+            rate2 = et / (es + et + eu + ev + ew + ex + ey)
+            rate3 = eu / (es + et + eu + ev + ew + ex + ey)
+            rate4 = ev / (es + et + eu + ev + ew + ex + ey)
+            rate5 = ew / (es + et + eu + ev + ew + ex + ey)
+            rate6 = ex / (es + et + eu + ev + ew + ex + ey)
+            rate7 = ey / (es + et + eu + ev + ew + ex + ey)
+            ' Cases test the unrounded value and leave gaps, so a difficulty such as 1.505 or
+            ' 2.205 matches no case and keeps the default "中".
+            Select Case difficulty
+                Case Is < 1
+                    difficultyLevel = "极难"
+                Case 1 To 1.5
+                    difficultyLevel = "困难"
+                Case 1.51 To 2.2
+                    difficultyLevel = "较难"
+                Case 2.209 To 3
+                    difficultyLevel = "中"
+                Case 3.01 To 4.5
+                    difficultyLevel = "简单"
+                Case Is > 4.5
+                    difficultyLevel = "极简单"
+            End Select
+            ' Lower win rates give stronger levels. Values in the gaps above 25 and 35, such as
+            ' 25.005, match no case and keep "中".
+            Select Case winRate
+                Case Is < 10
+                    winLevel = "超强"
+                Case 10 To 25
+                    winLevel = "强"
+                Case 25.01 To 35
+                    winLevel = "较强"
+                Case 35.01 To 50
+                    winLevel = "中"
+                Case Is > 50
+                    winLevel = "弱"
+            End Select
+            ' Per-mille values. For example, 5/18 = 0.2778 rounds to 0.278 and becomes 278.
+            rate1 = (Math.Round(rate1, 3) * 1000)
+            rate2 = (Math.Round(rate2, 3) * 1000)
+            rate3 = (Math.Round(rate3, 3) * 1000)
+            rate4 = (Math.Round(rate4, 3) * 1000)
+            rate5 = (Math.Round(rate5, 3) * 1000)
+            rate6 = (Math.Round(rate6, 3) * 1000)
+            rate7 = (Math.Round(rate7, 3) * 1000)
+            maxRate = Max(CInt(rate1), CInt(rate2), CInt(rate3), CInt(rate4), CInt(rate5), CInt(rate6), CInt(rate7))
+            ' Ties go to the first branch in this order, so rate1 beats any equal share. rate3 and
+            ' rate7 both give "节奏流".
+            If rate1 = maxRate Then
+                tactic = "生存流"
+            ElseIf rate2 = maxRate Then
+                tactic = "发育偏后期"
+            ElseIf rate3 = maxRate Then
+                tactic = "节奏流"
+            ElseIf rate4 = maxRate Then
+                tactic = "强势期中流"
+            ElseIf rate5 = maxRate Then
+                tactic = "均衡型"
+            ElseIf rate6 = maxRate Then
+                tactic = "超鬼流"
+            ElseIf rate7 = maxRate Then
+                tactic = "节奏流"
+            End If
+            Select Case fa
+                Case Is < 1200
+                    rank = "初级炮"
+                Case 1200 To 1399
+                    rank = "初级勇士"
+                Case 1400 To 1599
+                    rank = "中级勇士"
+                Case 1600 To 1799
+                    rank = "高级勇士"
+                Case 1800 To 1999
+                    rank = "初级炮灰"
+                Case 2000 To 2199
+                    rank = "中级炮灰"
+                Case 2200 To 2399
+                    rank = "高级炮灰"
+                Case 2400 To 2599
+                    rank = "大师炮灰"
+                Case Is >= 2600
+                    rank = "炮灰王者"
+            End Select
+            ' Rounding comes after grading, so the levels above use full precision. This only
+            ' shortens the displayed numbers.
+            difficulty = Math.Round(difficulty, 3)
+            winRate = Math.Round(winRate, 3)
+            ' Str puts a leading space before non-negative numbers, giving "统计 1500战斗力".
+            Me.RichTextBox1.Text = "----" & Me.TextBox10.Text & "的英雄数据统计" & Str(fa) & "战斗力----" & rank
+            Me.RichTextBox1.Text = Me.RichTextBox1.Text & "------------------------------英雄个性：" & rank & "------------------------------"
+            Me.RichTextBox1.Text = Me.RichTextBox1.Text & vbCrLf & "●" & Me.TextBox10.Text & "的英雄难度为：" & Str(difficulty) & "------（难度级别：" & difficultyLevel
+            Me.RichTextBox1.Text = Me.RichTextBox1.Text & vbCrLf & "●" & Me.TextBox10.Text & "的英雄胜率为：" & Str(winRate) & "------（胜率等级：" & winLevel
+            Me.RichTextBox1.Text = Me.RichTextBox1.Text & vbCrLf & "●" & Me.TextBox10.Text & "的英雄战术为：" & tactic
+            Me.RichTextBox1.Text = Me.RichTextBox1.Text & vbCrLf & "------"
+            MsgBox("统计完毕，请截取战斗力比例")
+        Catch
+        End Try
+    End Sub
+
+    Private Sub gv()
+        Try
+            If fp = False Then
+                Me.Label16.Text = "正在获取" & Me.TextBox10.Text & "的全部战绩请稍后......"
+                ' Clearing fc drops a previous player's rows, so the grid counts in fv start from
+                ' this fetch.
+                fc.Clear()
+                fo = 0
+                '计数器清零模块
+                fd = False
+                fe = False
+                ff = False
+                fg = False
+                fh = False
+                fi = False
+                fj = False
+                fk = False
+                fl = False
+                fm = False
+                fn = False
+                Me.Button2.Enabled = True
+            Else
+                MsgBox(Me.TextBox10.Text & "的全部战绩已获取，下一步计算战力即可")
+            End If
+        Catch '异常处理
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Reads the first &lt;p&gt; of WebBrowser2. The "对 局" page fills the statistic boxes, and the
+    ''' "对局记录" page reads the page count and clicks "末页".
+    ''' </summary>
+    Private Sub ft(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim html As String
+        html = Me.WebBrowser2.Document.GetElementsByTagName("p")(0).InnerHtml
+        If InStr(html, "对 局") > 0 Then
+            html = Me.WebBrowser2.Document.GetElementsByTagName("p")(0).InnerHtml
+            Me.ProgressBar1.Value = CInt(Me.ProgressBar1.Maximum * 0.3)
+            Me.RichTextBox1.Text = "------正在获取" & Me.TextBox10.Text & "的个人生涯数据。------"
+            Dim temp, value As String
+            Dim cells As MatchCollection
+            ' Cells are taken by position, so indexes 9 to 18 depend on the page's table order.
+            ' Fewer than 19 matches throws, and this method has no Try.
+            Dim cellRegex As New Regex("<td[^\>]+>(?!<)\s*([^\t\f]*?)\s*?(?=<)")
+            cells = cellRegex.Matches(html.ToString)
+            temp = Replace(cells(9).Value, ">", String.Empty)
+            value = Replace(temp, "<", String.Empty)
+            Me.TextBox2.Text = value
+            temp = Replace(cells(10).Value, ">", String.Empty)
+            value = Replace(temp, "<", String.Empty)
+            Me.TextBox320.Text = value
+            temp = Replace(cells(11).Value, ">", String.Empty)
+            value = Replace(temp, "<", String.Empty)
+            Me.TextBox9.Text = value
+            temp = Replace(cells(12).Value, ">", String.Empty)
+            value = Replace(temp, "<", String.Empty)
+            Me.TextBox1.Text = value
+            temp = Replace(cells(13).Value, ">", String.Empty)
+            value = Replace(temp, "<", String.Empty)
+            Me.TextBox3.Text = value
+            temp = Replace(cells(14).Value, ">", String.Empty)
+            value = Replace(temp, "<", String.Empty)
+            Me.TextBox4.Text = value
+            temp = Replace(cells(15).Value, ">", String.Empty)
+            value = Replace(temp, "<", String.Empty)
+            Me.TextBox5.Text = value
+            temp = Replace(cells(16).Value, ">", String.Empty)
+            value = Replace(temp, "<", String.Empty)
+            Me.TextBox6.Text = value
+            temp = Replace(cells(17).Value, ">", String.Empty)
+            value = Replace(temp, "<", String.Empty)
+            Me.TextBox7.Text = value
+            temp = Replace(cells(18).Value, ">", String.Empty)
+            value = Replace(temp, "<", String.Empty)
+            Me.TextBox8.Text = value
+            Me.ProgressBar1.Value = CInt(Me.ProgressBar1.Maximum * 0.5)
+            ' When the page contains "战斗力指数", the box gets a status text instead of a number and
+            ' Button1 is disabled.
+            If InStr(html, "战斗力指数") > 0 Then
+                Me.txtzhanlingzhi.Text = "系统已统计！"
+                Me.RichTextBox1.Text = "----正在获取" & Me.TextBox10.Text & "的英雄数据统计---战斗力----"
+                Me.Button1.Enabled = False
+            Else
+                fs()
+            End If
+        End If
+        If InStr(html, "对局记录") > 0 Then
+            '查询最后的页码
+            Me.ProgressBar1.Value = CInt(Me.ProgressBar1.Maximum * 0.9)
+            Me.RichTextBox1.Text = "----正在获取" & Me.TextBox10.Text & "的英雄数据统计---战斗力----"
+            html = Me.WebBrowser2.Document.GetElementsByTagName("p")(0).InnerHtml '页码信息
+            Dim startText As String = "共"
+            Dim endText As String = "页"
+            Me.txtzhanlingzhi.Text = fq(html, startText, endText)
+            Dim index As Integer
+            For index = 0 To Me.WebBrowser2.Document.GetElementsByTagName("span").Count - 1
+                If Me.WebBrowser2.Document.GetElementsByTagName("span")(index).OuterText = "末页" Then
+                    Me.WebBrowser2.Document.GetElementsByTagName("span")(index).InvokeMember("Click")
+                    Exit For
+                End If
+            Next
+            gv()
+            If fq(html, startText, endText) <> String.Empty Then
+                Me.RichTextBox1.Text = "----正在获取" & Me.TextBox10.Text & "的战绩，已完成页！"
+                Me.Button1.Enabled = False
+            End If
+        End If
+    End Sub
+
+    Private Sub fu(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' Passing True keeps the text on the clipboard after the program exits. The message shows
+        ' only if reading it back gives the same text.
+        Clipboard.SetDataObject(Me.RichTextBox1.Text, True)
+        If Clipboard.GetText() = Me.RichTextBox1.Text Then
+            MsgBox("截图已复制剪贴板")
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Appends parsed records from each WebBrowser3 page to fc until the grid holds as many records
+    ''' as the page has iss-trigger links.
+    ''' </summary>
+    Private Sub fv(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            Dim html As String
+            html = Me.WebBrowser3.Document.GetElementsByTagName("p")(0).InnerHtml
+            If InStr(html, "对 局") > 0 Then
+                If InStr(html, "读入个人游戏中保存的录像") > 0 Or InStr(html, "移动到第") > 0 Then
+                    Dim triggers As MatchCollection
+                    Dim triggerRegex As New Regex("<a iss-trigger[^\>]+>(?!<)\s*([^\t\f]*?)\s*?(?=<)")
+                    triggers = triggerRegex.Matches(html.ToString)
+                    ' Completion needs grid rows less one to equal the link count exactly.
+                    If Me.DataGridView1.Rows.Count - 1 = triggers.Count Then
+                        Me.Button2.Enabled = False
+                        Me.Label16.Text = "----已获取" & Me.TextBox10.Text & "的全部对局记录。"
+                        Me.ProgressBar1.Value = Me.ProgressBar1.Maximum
+                        fd = False
+                        fe = False
+                        ff = False
+                        fg = False
+                        fh = False
+                        fi = False
+                        fj = False
+                        fk = False
+                        fl = False
+                        fm = False
+                        fn = False
+                        Dim index As Integer
+                        For index = 0 To Me.WebBrowser3.Document.GetElementsByTagName("span").Count - 1
+                            If Me.WebBrowser3.Document.GetElementsByTagName("span")(index).OuterText = "对 局" Then
+                                Me.WebBrowser3.Document.GetElementsByTagName("span")(index).InvokeMember("Click")
+                                Exit For
+                            End If
+                        Next
+                        Me.Button3.Enabled = True
+                    Else
+                        If triggers.Count > 0 Then
+                            Dim loaderRegex As New Regex("<tr iss-loader[^\>]+>(?!<)\s*([^\t\f]*?)\s*?(?=<)")
+                            Dim loaderRows As MatchCollection
+                            loaderRows = loaderRegex.Matches(html.ToString)
+                            Dim rowRegex As New Regex("<tr>(?!<)\s*([^\t\f]*?)\s*?(?=<)")
+                            Dim plainRows As MatchCollection
+                            plainRows = rowRegex.Matches(html.ToString)
+                            ' Every match from both patterns is appended. Nothing skips a key
+                            ' already in fc, so a record that appears on another load is added
+                            ' again.
+                            For index As Integer = 0 To loaderRows.Count - 1
+                                fr(loaderRows(index).Value)
+                            Next
+                            For index As Integer = 0 To plainRows.Count - 1
+                                fr(plainRows(index).Value)
+                            Next
+                            Me.DataGridView1.DataSource = fc
+                            ' Columns 1 to 8 must exist once fc is bound.
+                            For index As Integer = 1 To 8
+                                Me.DataGridView1.Columns(index).Width = 60
+                            Next
+                            fu()
+                            Me.ProgressBar1.Maximum = triggers.Count
+                            Me.ProgressBar1.Value = Me.DataGridView1.Rows.Count - 1
+                            ' triggers.Count is above 0 in this branch. For example, 20 records of
+                            ' 30 links shows about 66.7%.
+                            Me.Label19.Text = "完成度：" & Str(Math.Round((Me.DataGridView1.Rows.Count - 1) / triggers.Count, 3) * 100) & "%"
+                        Else
+                            Me.Label16.Text = "没有对局信息！"
+                        End If
+                    End If
+                Else
+                    Dim index As Integer
+                    For index = 0 To Me.WebBrowser3.Document.GetElementsByTagName("p").Count - 1
+                        ' The WebBrowser DOM exposes the class attribute as "className". The first
+                        ' <p> with exactly this class is clicked when the page has neither marker
+                        ' above.
+                        If Me.WebBrowser3.Document.GetElementsByTagName("p")(index).GetAttribute("className") = "btn-group text-center" Then
+                            Me.WebBrowser3.Document.GetElementsByTagName("p")(index).InvokeMember("Click")
+                            Exit For
+                        End If
+                    Next
+                End If
+            End If
+        Catch
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Writes the second unit-type match into column 9 of every grid row whose column 0 equals the
+    ''' record's key. The record needs at least two matches.
+    ''' </summary>
+    Private Sub fq(ByVal record As String)
+        Dim typeRegex As New Regex("(戟兵|弓兵|骑兵|术士)")
+        Dim values As MatchCollection = typeRegex.Matches(record)
+        Dim key As String
+        Dim row As DataRow = fc.NewRow
+        key = fq(record, "</strong></h4>", "（")
+        If key = String.Empty Then
+            If InStr(record, "px;width:16px") > 0 Then
+                key = "5399"
+            ElseIf InStr(record, "png"" />&nbsp;</span></span>最近MVP") > 0 Then
+                key = "5502"
+            ElseIf InStr(record, "png"" />&nbsp;</span></span>最多助攻") > 0 Then
+                key = "5479"
+            ElseIf InStr(record, "png"" />&nbsp;</span></span>连胜闪耀") > 0 Then
+                key = "5500"
+            End If
+        End If
+        For index As Integer = 0 To Me.DataGridView1.Rows.Count - 1
+            If Me.DataGridView1.Rows(index).Cells(0).Value = key Then
+                Me.DataGridView1.Rows(index).Cells(9).Value = Int(values(1).Value)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Builds one fc row: the key in column 0 and the first eight matches in columns 1 to 8. Fewer
+    ''' than eight matches throws before Rows.Add, so no partial row is added.
+    ''' </summary>
+    Private Sub fr(ByVal record As String)
+        Dim typeRegex As New Regex("(戟兵|弓兵|骑兵|术士)")
+        Dim values As MatchCollection = typeRegex.Matches(record)
+        Dim row As DataRow = fc.NewRow
+        row(0) = fq(record, "</strong></h4>", "（")
+        ' When the text between the markers is empty, a fixed key is chosen from markup fragments.
+        ' If none is present, the key stays empty.
+        If row(0) = String.Empty Then
+            If InStr(record, "px;width:16px") > 0 Then
+                row(0) = "5399"
+            ElseIf InStr(record, "png"" />&nbsp;</span></span>最近MVP") > 0 Then
+                row(0) = "5502"
+            ElseIf InStr(record, "png"" />&nbsp;</span></span>最多助攻") > 0 Then
+                row(0) = "5479"
+            ElseIf InStr(record, "png"" />&nbsp;</span></span>连胜闪耀") > 0 Then
+                row(0) = "5500"
+            End If
+        End If
+        row(1) = values(0).Value
+        row(2) = Int(values(1).Value)
+        row(3) = Int(values(2).Value)
+        row(4) = Int(values(3).Value)
+        row(5) = Int(values(4).Value)
+        row(6) = Int(values(5).Value)
+        row(7) = Int(values(6).Value)
+        row(8) = Int(values(7).Value)
+        fc.Rows.Add(row)
+    End Sub
+
+    ''' <summary>
+    ''' Acts only at exact counts 0, 10, … 100 of grid rows less one. Each step clears the previous
+    ''' flag, sets the next and calls fw. Any other count, including one that jumps past a multiple
+    ''' of ten, changes nothing.
+    ''' </summary>
+    Private Sub fu()
+        Select Case Me.DataGridView1.Rows.Count - 1
+            Case 0
+                fw()
+            Case 10
+                fd = False
+                fe = True
+                fw()
+            Case 20
+                fe = False
+                ff = True
+                fw()
+            Case 30
+                ff = False
+                fg = True
+                fw()
+            Case 40
+                fg = False
+                fh = True
+                fw()
+            Case 50
+                fh = False
+                fi = True
+                fw()
+            Case 60
+                fi = False
+                fj = True
+                fw()
+            Case 70
+                fj = False
+                fk = True
+                fw()
+            Case 80
+                fk = False
+                fl = True
+                fw()
+            Case 90
+                fl = False
+                fm = True
+                fw()
+            Case 100
+                fm = False
+                fn = True
+                fw()
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Same steps keyed by fo in bands of ten. 0 sets fd, 1 to 10 already moves to fe, and values
+    ''' below 0 or above 100 do nothing.
+    ''' </summary>
+    Private Sub fv()
+        Select Case fo
+            Case 0
+                fd = True
+                fw()
+            Case 1 To 10
+                fd = False
+                fe = True
+                fw()
+            Case 11 To 20
+                fe = False
+                ff = True
+                fw()
+            Case 21 To 30
+                ff = False
+                fg = True
+                fw()
+            Case 31 To 40
+                fg = False
+                fh = True
+                fw()
+            Case 41 To 50
+                fh = False
+                fi = True
+                fw()
+            Case 51 To 60
+                fi = False
+                fj = True
+                fw()
+            Case 61 To 70
+                fj = False
+                fk = True
+                fw()
+            Case 71 To 80
+                fk = False
+                fl = True
+                fw()
+            Case 81 To 90
+                fl = False
+                fm = True
+                fw()
+            Case 91 To 100
+                fm = False
+                fn = True
+                fw()
+        End Select
+    End Sub
+End Class
