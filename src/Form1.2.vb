@@ -132,101 +132,101 @@ Partial Public Class Form1
         Dim sum, avr As Double
         sum = 0
         avr = 0
-        For idx = 0 To DataGridView2.Rows.Count - 1
+        For idx = 0 To DataGridView1.Rows.Count - 1
             ' Only rows whose first column shows one of the listed names are counted. Duplicate
             ' rows for the same name each add to both the sum and the count.
-            Select Case DataGridView2.Rows(idx).Cells(0).FormattedValue
+            Select Case DataGridView1.Rows(idx).Cells(0).FormattedValue
                 Case i.av(-1465090065)
                     ' Column 10 is added through implicit conversion, so a cell that cannot
                     ' convert to Double throws out of this function.
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090056)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090549)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090538)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090525)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090516)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090499)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090488)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090475)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090464)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090445)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090434)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090423)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090406)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090389)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090380)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090357)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090348)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090331)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090314)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090811)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090794)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090777)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090772)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090753)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090744)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090727)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090714)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090697)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
                 Case i.av(-1465090682)
-                    sum = sum + DataGridView2.Rows(idx).Cells(10).Value
+                    sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     avr = avr + 1
 
                 Case Else

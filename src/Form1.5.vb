@@ -4,7 +4,7 @@ Imports Microsoft.Office.Interop
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Dim dt_data As DataTable
+    Dim dt_data As New DataTable
     Dim InDown As Boolean
 
     ''' <summary>
@@ -193,6 +193,23 @@ Partial Public Class Form1
                 pb_jindu.Value = pb_jindu.Maximum * 0.1
             End If
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Copies each row of page's list that has a cell for every column of dt_data into dt_data.
+    ''' </summary>
+    Private Sub getNewData()
+        For Each tr As HtmlElement In page.Document.GetElementsByTagName("tr")
+            Dim cells As HtmlElementCollection = tr.GetElementsByTagName("td")
+            If cells.Count >= dt_data.Columns.Count Then
+                Dim row As DataRow = dt_data.NewRow
+                For i As Integer = 0 To dt_data.Columns.Count - 1
+                    row(i) = cells(i).InnerText
+                Next
+                dt_data.Rows.Add(row)
+            End If
+        Next
+        DataGridView1.DataSource = dt_data
     End Sub
 
     Private Sub Form1_Load(ByVal sender As Object, _

@@ -1,5 +1,4 @@
 Imports Microsoft.Office.Interop
-Imports System.IO.File
 Imports System.Text.RegularExpressions
 
 Partial Public Class Form1
@@ -189,9 +188,9 @@ Partial Public Class Form1
         Try
             If fp = False Then
                 Me.Label16.Text = "正在获取" & Me.TextBox10.Text & "的全部战绩请稍后......"
-                ' Clearing fc drops a previous player's rows, so the grid counts in fv start from
+                ' Clearing dt_data drops a previous player's rows, so the grid counts in fv start from
                 ' this fetch.
-                fc.Clear()
+                dt_data.Clear()
                 fo = 0
                 '计数器清零模块
                 fd = False
@@ -278,7 +277,7 @@ Partial Public Class Form1
             html = Me.WebBrowser2.Document.GetElementsByTagName("p")(0).InnerHtml '页码信息
             Dim startText As String = "共"
             Dim endText As String = "页"
-            Me.txtzhanlingzhi.Text = fq(html, startText, endText)
+            Me.txtzhanlingzhi.Text = GetMidStr(html, startText, endText)
             Dim index As Integer
             For index = 0 To Me.WebBrowser2.Document.GetElementsByTagName("span").Count - 1
                 If Me.WebBrowser2.Document.GetElementsByTagName("span")(index).OuterText = "末页" Then
@@ -287,7 +286,7 @@ Partial Public Class Form1
                 End If
             Next
             gv()
-            If fq(html, startText, endText) <> String.Empty Then
+            If GetMidStr(html, startText, endText) <> String.Empty Then
                 Me.RichTextBox1.Text = "----正在获取" & Me.TextBox10.Text & "的战绩，已完成页！"
                 Me.Button1.Enabled = False
             End If
@@ -304,7 +303,7 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Appends parsed records from each WebBrowser3 page to fc until the grid holds as many records
+    ''' Appends parsed records from each WebBrowser3 page to dt_data until the grid holds as many records
     ''' as the page has iss-trigger links.
     ''' </summary>
     Private Sub fv(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -349,7 +348,7 @@ Partial Public Class Form1
                             Dim plainRows As MatchCollection
                             plainRows = rowRegex.Matches(html.ToString)
                             ' Every match from both patterns is appended. Nothing skips a key
-                            ' already in fc, so a record that appears on another load is added
+                            ' already in dt_data, so a record that appears on another load is added
                             ' again.
                             For index As Integer = 0 To loaderRows.Count - 1
                                 fr(loaderRows(index).Value)
@@ -357,7 +356,7 @@ Partial Public Class Form1
                             For index As Integer = 0 To plainRows.Count - 1
                                 fr(plainRows(index).Value)
                             Next
-                            Me.DataGridView1.DataSource = fc
+                            Me.DataGridView1.DataSource = dt_data
                             ' Columns 1 to 8 must exist once fc is bound.
                             For index As Integer = 1 To 8
                                 Me.DataGridView1.Columns(index).Width = 60
@@ -397,8 +396,8 @@ Partial Public Class Form1
         Dim typeRegex As New Regex("(戟兵|弓兵|骑兵|术士)")
         Dim values As MatchCollection = typeRegex.Matches(record)
         Dim key As String
-        Dim row As DataRow = fc.NewRow
-        key = fq(record, "</strong></h4>", "（")
+        Dim row As DataRow = dt_data.NewRow
+        key = GetMidStr(record, "</strong></h4>", "（")
         If key = String.Empty Then
             If InStr(record, "px;width:16px") > 0 Then
                 key = "5399"
@@ -418,14 +417,14 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Builds one fc row: the key in column 0 and the first eight matches in columns 1 to 8. Fewer
+    ''' Builds one dt_data row: the key in column 0 and the first eight matches in columns 1 to 8. Fewer
     ''' than eight matches throws before Rows.Add, so no partial row is added.
     ''' </summary>
     Private Sub fr(ByVal record As String)
-        Dim typeRegex As New Regex("(戟兵|弓兵|骑兵|术士)")
+        Dim typeRegex As New Regex("\b(\d+)\b")
         Dim values As MatchCollection = typeRegex.Matches(record)
-        Dim row As DataRow = fc.NewRow
-        row(0) = fq(record, "</strong></h4>", "（")
+        Dim row As DataRow = dt_data.NewRow
+        row(0) = GetMidStr(record, "</strong></h4>", "（")
         ' When the text between the markers is empty, a fixed key is chosen from markup fragments.
         ' If none is present, the key stays empty.
         If row(0) = String.Empty Then
@@ -447,7 +446,7 @@ Partial Public Class Form1
         row(6) = Int(values(5).Value)
         row(7) = Int(values(6).Value)
         row(8) = Int(values(7).Value)
-        fc.Rows.Add(row)
+        dt_data.Rows.Add(row)
     End Sub
 
     ''' <summary>
@@ -458,47 +457,47 @@ Partial Public Class Form1
     Private Sub fu()
         Select Case Me.DataGridView1.Rows.Count - 1
             Case 0
-                fw()
+                ClickTargetElement()
             Case 10
                 fd = False
                 fe = True
-                fw()
+                ClickTargetElement()
             Case 20
                 fe = False
                 ff = True
-                fw()
+                ClickTargetElement()
             Case 30
                 ff = False
                 fg = True
-                fw()
+                ClickTargetElement()
             Case 40
                 fg = False
                 fh = True
-                fw()
+                ClickTargetElement()
             Case 50
                 fh = False
                 fi = True
-                fw()
+                ClickTargetElement()
             Case 60
                 fi = False
                 fj = True
-                fw()
+                ClickTargetElement()
             Case 70
                 fj = False
                 fk = True
-                fw()
+                ClickTargetElement()
             Case 80
                 fk = False
                 fl = True
-                fw()
+                ClickTargetElement()
             Case 90
                 fl = False
                 fm = True
-                fw()
+                ClickTargetElement()
             Case 100
                 fm = False
                 fn = True
-                fw()
+                ClickTargetElement()
         End Select
     End Sub
 
@@ -510,47 +509,47 @@ Partial Public Class Form1
         Select Case fo
             Case 0
                 fd = True
-                fw()
+                ClickTargetElement()
             Case 1 To 10
                 fd = False
                 fe = True
-                fw()
+                ClickTargetElement()
             Case 11 To 20
                 fe = False
                 ff = True
-                fw()
+                ClickTargetElement()
             Case 21 To 30
                 ff = False
                 fg = True
-                fw()
+                ClickTargetElement()
             Case 31 To 40
                 fg = False
                 fh = True
-                fw()
+                ClickTargetElement()
             Case 41 To 50
                 fh = False
                 fi = True
-                fw()
+                ClickTargetElement()
             Case 51 To 60
                 fi = False
                 fj = True
-                fw()
+                ClickTargetElement()
             Case 61 To 70
                 fj = False
                 fk = True
-                fw()
+                ClickTargetElement()
             Case 71 To 80
                 fk = False
                 fl = True
-                fw()
+                ClickTargetElement()
             Case 81 To 90
                 fl = False
                 fm = True
-                fw()
+                ClickTargetElement()
             Case 91 To 100
                 fm = False
                 fn = True
-                fw()
+                ClickTargetElement()
         End Select
     End Sub
 End Class

@@ -212,7 +212,7 @@ Partial Public Class Form1
         hb = gs()
         Dim rp As Double = gt()
         Dim hh As Double = gu()
-        Dim yy As Double = ft()
+        Dim yy As Double = getAVG()
 
         ' The first assignment replaces any earlier report and each later line appends to it. The
         ' pairs appear in the order columns 1, 9, then 10, followed by the summary.

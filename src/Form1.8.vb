@@ -2,7 +2,7 @@ Imports System.Text.RegularExpressions
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Dim dt As DataTable
+    Dim dt As New DataTable
     Dim loadedCount As Integer
     Dim isFinished As Boolean
     Private Sub OnPageLoaded(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -128,6 +128,40 @@ Partial Public Class Form1
         Catch
 
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Gives dt its columns on the first call: the issue number, nine numbers and the score.
+    ''' </summary>
+    Private Sub LoadMatchList()
+        If dt.Columns.Count > 0 Then
+            Exit Sub
+        End If
+        dt.Columns.Add("期号")
+        For Each name As String In New String() {"基数", "预期分值兑彩金率", "回头率", "数据4", "数据5", "数据6", "数据7", "上期下注", "本期下注"}
+            dt.Columns.Add(name, GetType(Decimal))
+        Next
+        dt.Columns.Add("总分", GetType(Decimal))
+    End Sub
+
+    ''' <summary>
+    ''' Adds one dt row from the texts of a fragment's first ten cells, tags stripped; an empty
+    ''' cell stays blank. A fragment with fewer cells adds nothing.
+    ''' </summary>
+    Private Sub ParseMatch(ByVal fragment As String)
+        Dim cells As MatchCollection
+        cells = New Regex("<TD[^>]*>((.|[\r\n])*?)</TD>", RegexOptions.IgnoreCase).Matches(fragment)
+        If cells.Count < 10 Then
+            Exit Sub
+        End If
+        Dim row As DataRow = dt.NewRow
+        For i = 0 To 9
+            Dim text As String = Regex.Replace(cells(i).Groups(1).Value, "<[^>]*>", String.Empty).Trim
+            If text <> String.Empty Then
+                row(i) = text
+            End If
+        Next
+        dt.Rows.Add(row)
     End Sub
 
     Private Sub OpenHomePage(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)

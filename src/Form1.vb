@@ -127,7 +127,7 @@ Partial Public Class Form1
 		''返回strLeft和strRight中间部分，并且区分大小写
 		'全角双引号""用半角双引号"代替
 		'设源字符串为 Str1,左字符串为 Str2,右字符串 Str3,中间字符串为 Str4
-		Dim Loc_Str2_1, Loc_Str3_1 As Long
+		Dim Loc_Str2_1, Loc_Str3_1 As Integer
 		Dim tmpStr As String = String.Empty
 		Loc_Str2_1 = InStr(SourceStr, strLeft)                  '取 Str2 的首字符在 Str1 中的位置
 		If Loc_Str2_1 > 0 Then
