@@ -61,31 +61,31 @@ Partial Class Form1
         '
         'TabPage5: the career statistics, the report and the fetched records
         '
-        Me.Label5 = Caption(Me.TabPage5, "玩家", 10, 10)
-        Me.TextBox10 = Box(Me.TabPage5, 80, 10)
-        Me.Label6 = Caption(Me.TabPage5, "对局", 170, 10)
-        Me.TextBox2 = Box(Me.TabPage5, 240, 10)
-        Me.Label7 = Caption(Me.TabPage5, "生存流", 330, 10)
-        Me.TextBox1 = Box(Me.TabPage5, 400, 10)
-        Me.Label8 = Caption(Me.TabPage5, "发育偏后期", 490, 10)
-        Me.TextBox3 = Box(Me.TabPage5, 560, 10)
-        Me.Label9 = Caption(Me.TabPage5, "节奏流", 650, 10)
-        Me.TextBox4 = Box(Me.TabPage5, 720, 10)
-        Me.Label10 = Caption(Me.TabPage5, "强势期中流", 810, 10)
-        Me.TextBox5 = Box(Me.TabPage5, 880, 10)
-        Me.Label11 = Caption(Me.TabPage5, "均衡型", 10, 40)
-        Me.TextBox6 = Box(Me.TabPage5, 80, 40)
-        Me.Label12 = Caption(Me.TabPage5, "超鬼流", 170, 40)
-        Me.TextBox7 = Box(Me.TabPage5, 240, 40)
-        Me.Label13 = Caption(Me.TabPage5, "节奏流", 330, 40)
-        Me.TextBox8 = Box(Me.TabPage5, 400, 40)
-        Me.Label14 = Caption(Me.TabPage5, "其他", 490, 40)
-        Me.TextBox320 = Box(Me.TabPage5, 560, 40)
-        Me.Label15 = Caption(Me.TabPage5, "参考", 650, 40)
-        Me.TextBox9 = Box(Me.TabPage5, 720, 40)
-        Me.Label17 = Caption(Me.TabPage5, "战斗力", 810, 40)
-        Me.txtzhanlingzhi = Box(Me.TabPage5, 880, 40)
-        Me.Label18 = Caption(Me.TabPage5, "类别", 10, 70)
+        Me.Label5 = Caption(Me.TabPage5, "Label5", "玩家", 10, 10)
+        Me.TextBox10 = Box(Me.TabPage5, "TextBox10", 80, 10)
+        Me.Label6 = Caption(Me.TabPage5, "Label6", "对局", 170, 10)
+        Me.TextBox2 = Box(Me.TabPage5, "TextBox2", 240, 10)
+        Me.Label7 = Caption(Me.TabPage5, "Label7", "生存流", 330, 10)
+        Me.TextBox1 = Box(Me.TabPage5, "TextBox1", 400, 10)
+        Me.Label8 = Caption(Me.TabPage5, "Label8", "发育偏后期", 490, 10)
+        Me.TextBox3 = Box(Me.TabPage5, "TextBox3", 560, 10)
+        Me.Label9 = Caption(Me.TabPage5, "Label9", "节奏流", 650, 10)
+        Me.TextBox4 = Box(Me.TabPage5, "TextBox4", 720, 10)
+        Me.Label10 = Caption(Me.TabPage5, "Label10", "强势期中流", 810, 10)
+        Me.TextBox5 = Box(Me.TabPage5, "TextBox5", 880, 10)
+        Me.Label11 = Caption(Me.TabPage5, "Label11", "均衡型", 10, 40)
+        Me.TextBox6 = Box(Me.TabPage5, "TextBox6", 80, 40)
+        Me.Label12 = Caption(Me.TabPage5, "Label12", "超鬼流", 170, 40)
+        Me.TextBox7 = Box(Me.TabPage5, "TextBox7", 240, 40)
+        Me.Label13 = Caption(Me.TabPage5, "Label13", "节奏流", 330, 40)
+        Me.TextBox8 = Box(Me.TabPage5, "TextBox8", 400, 40)
+        Me.Label14 = Caption(Me.TabPage5, "Label14", "其他", 490, 40)
+        Me.TextBox320 = Box(Me.TabPage5, "TextBox320", 560, 40)
+        Me.Label15 = Caption(Me.TabPage5, "Label15", "参考", 650, 40)
+        Me.TextBox9 = Box(Me.TabPage5, "TextBox9", 720, 40)
+        Me.Label17 = Caption(Me.TabPage5, "Label17", "战斗力", 810, 40)
+        Me.txtzhanlingzhi = Box(Me.TabPage5, "txtzhanlingzhi", 880, 40)
+        Me.Label18 = Caption(Me.TabPage5, "Label18", "类别", 10, 70)
         Me.ComboBox1 = New System.Windows.Forms.ComboBox()
         Me.ComboBox1.Name = "ComboBox1"
         Me.ComboBox1.SetBounds(80, 70, 80, 20)
@@ -104,9 +104,9 @@ Partial Class Form1
         Me.ProgressBar1.Name = "ProgressBar1"
         Me.ProgressBar1.SetBounds(10, 100, 400, 20)
         Me.TabPage5.Controls.Add(Me.ProgressBar1)
-        Me.Label16 = Caption(Me.TabPage5, "", 420, 100)
+        Me.Label16 = Caption(Me.TabPage5, "Label16", "", 420, 100)
         Me.Label16.Width = 360
-        Me.Label19 = Caption(Me.TabPage5, "", 790, 100)
+        Me.Label19 = Caption(Me.TabPage5, "Label19", "", 790, 100)
         Me.Label19.Width = 170
         Me.RichTextBox1 = New System.Windows.Forms.RichTextBox()
         Me.RichTextBox1.Name = "RichTextBox1"
@@ -131,14 +131,11 @@ Partial Class Form1
         '
         'TabPage6: the login page
         '
-        Me.Label20 = Caption(Me.TabPage6, "账号", 10, 10)
-        Me.TextBoxUser = Box(Me.TabPage6, 80, 10)
-        Me.TextBoxUser.Name = "TextBoxUser"
-        Me.Label21 = Caption(Me.TabPage6, "登录", 170, 10)
-        Me.TextBox22 = Box(Me.TabPage6, 240, 10)
-        Me.TextBox22.Name = "TextBox22"
-        Me.状态标签 = Caption(Me.TabPage6, "", 330, 10)
-        Me.状态标签.Name = "状态标签"
+        Me.Label20 = Caption(Me.TabPage6, "Label20", "账号", 10, 10)
+        Me.TextBoxUser = Box(Me.TabPage6, "TextBoxUser", 80, 10)
+        Me.Label21 = Caption(Me.TabPage6, "Label21", "登录", 170, 10)
+        Me.TextBox22 = Box(Me.TabPage6, "TextBox22", 240, 10)
+        Me.状态标签 = Caption(Me.TabPage6, "状态标签", "", 330, 10)
         Me.状态标签.Width = 300
         Me.WebBrowser1 = Browser(Me.TabPage6, "WebBrowser1", 10, 40, 470, 550)
         AddHandler Me.WebBrowser1.DocumentCompleted, AddressOf fq
@@ -149,16 +146,14 @@ Partial Class Form1
         '
         'TabPage7: the data page
         '
-        Me.Label22 = Caption(Me.TabPage7, "信息源站点", 10, 10)
-        Me.ta_url = Box(Me.TabPage7, 80, 10)
-        Me.ta_url.Name = "ta_url"
+        Me.Label22 = Caption(Me.TabPage7, "Label22", "信息源站点", 10, 10)
+        Me.ta_url = Box(Me.TabPage7, "ta_url", 80, 10)
         Me.ta_url.Width = 300
         Me.pb_jindu = New System.Windows.Forms.ProgressBar()
         Me.pb_jindu.Name = "pb_jindu"
         Me.pb_jindu.SetBounds(390, 10, 200, 20)
         Me.TabPage7.Controls.Add(Me.pb_jindu)
-        Me.lb_note = Caption(Me.TabPage7, "", 600, 10)
-        Me.lb_note.Name = "lb_note"
+        Me.lb_note = Caption(Me.TabPage7, "lb_note", "", 600, 10)
         Me.lb_note.Width = 360
         Me.page = Browser(Me.TabPage7, "page", 10, 40, 470, 550)
         AddHandler Me.page.DocumentCompleted, AddressOf page_DownloadComplete
@@ -168,18 +163,14 @@ Partial Class Form1
         '
         'TabPage8: the match list
         '
-        Me.Label23 = Caption(Me.TabPage8, "分界值", 10, 10)
-        Me.TextBox_1 = Box(Me.TabPage8, 80, 10)
-        Me.TextBox_1.Name = "TextBox_1"
-        Me.Label24 = Caption(Me.TabPage8, "免庄分界线", 170, 10)
-        Me.TextBox_4 = Box(Me.TabPage8, 240, 10)
-        Me.TextBox_4.Name = "TextBox_4"
-        Me.Label25 = Caption(Me.TabPage8, "下期期号", 330, 10)
-        Me.TextBox_3 = Box(Me.TabPage8, 400, 10)
-        Me.TextBox_3.Name = "TextBox_3"
+        Me.Label23 = Caption(Me.TabPage8, "Label23", "分界值", 10, 10)
+        Me.TextBox_1 = Box(Me.TabPage8, "TextBox_1", 80, 10)
+        Me.Label24 = Caption(Me.TabPage8, "Label24", "免庄分界线", 170, 10)
+        Me.TextBox_4 = Box(Me.TabPage8, "TextBox_4", 240, 10)
+        Me.Label25 = Caption(Me.TabPage8, "Label25", "下期期号", 330, 10)
+        Me.TextBox_3 = Box(Me.TabPage8, "TextBox_3", 400, 10)
         Me.Button_3 = Command(Me.TabPage8, "Button_3", "Button_3", 490, 8, Nothing)
-        Me.Label_1 = Caption(Me.TabPage8, "", 580, 10)
-        Me.Label_1.Name = "Label_1"
+        Me.Label_1 = Caption(Me.TabPage8, "Label_1", "", 580, 10)
         Me.ProgressBar_1 = New System.Windows.Forms.ProgressBar()
         Me.ProgressBar_1.Name = "ProgressBar_1"
         Me.ProgressBar_1.SetBounds(650, 10, 310, 20)
@@ -225,15 +216,17 @@ Partial Class Form1
         Me.ResumeLayout(False)
     End Sub
 
-    Private Function Caption(page As System.Windows.Forms.TabPage, text As String, x As Integer, y As Integer) As System.Windows.Forms.Label
+    Private Function Caption(page As System.Windows.Forms.TabPage, name As String, text As String, x As Integer, y As Integer) As System.Windows.Forms.Label
         Caption = New System.Windows.Forms.Label()
+        Caption.Name = name
         Caption.Text = text
         Caption.SetBounds(x, y + 3, 68, 20)
         page.Controls.Add(Caption)
     End Function
 
-    Private Function Box(page As System.Windows.Forms.TabPage, x As Integer, y As Integer) As System.Windows.Forms.TextBox
+    Private Function Box(page As System.Windows.Forms.TabPage, name As String, x As Integer, y As Integer) As System.Windows.Forms.TextBox
         Box = New System.Windows.Forms.TextBox()
+        Box.Name = name
         Box.SetBounds(x, y, 80, 20)
         page.Controls.Add(Box)
     End Function
