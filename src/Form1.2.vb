@@ -55,9 +55,9 @@ Partial Public Class Form1
         If (e.CurrentProgress > 0 And e.MaximumProgress > 0) Then
 
             ProgressBar1.Maximum = CInt(e.MaximumProgress)
-            ' PerformStep adds the current progress to the value and stops at Maximum, so repeated
-            ' events push the bar up by each reported amount.
-            ProgressBar1.Step = CInt(e.CurrentProgress)
+            ' The reported progress is the total so far, so the step is what it adds to the value.
+            ' PerformStep stops at Maximum.
+            ProgressBar1.Step = CInt(e.CurrentProgress) - ProgressBar1.Value
             ProgressBar1.PerformStep()
 
         ElseIf WebBrowser1.ReadyState = WebBrowserReadyState.Complete Then
@@ -105,6 +105,7 @@ Partial Public Class Form1
 
             reader = New IO.StreamReader(WebBrowser1.DocumentStream, System.Text.Encoding.GetEncoding(i.av(-1465090246)))
             html = reader.ReadToEnd
+            reader.Close()
             If InStr(html, i.av(-1465090234)) > 0 Then
 
                 Dim firstField As HtmlElement = WebBrowser1.Document.All(i.av(-1465090209))

@@ -181,6 +181,7 @@ Partial Public Class Form1
                    New System.IO.StreamReader( _
                        page.DocumentStream, System.Text.Encoding.GetEncoding(936))
         Dim cont As String = sr.ReadToEnd()
+        sr.Close()
         If ta_url.Text = String.Empty Then
             MsgBox("请输入信息源站点")
         Else

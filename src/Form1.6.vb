@@ -44,8 +44,7 @@ Partial Public Class Form1
 
     Private Sub fs(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            ' Disabled first, and nothing below re-enables it, even when the method ends in the
-            ' Catch.
+            ' Disabled first; the Catch enables it again so that the numbers can be corrected.
             Me.Button1.Enabled = False
             Dim rate1, rate2, rate3, rate4, rate5, rate6, rate7 As Double
             Dim difficultyLevel As String = "中"
@@ -55,7 +54,7 @@ Partial Public Class Form1
             Dim maxRate As Integer
             Dim difficulty, winRate As Double
             ' CInt throws on empty or non-numeric text and rounds fractions. Any failure here
-            ' skips the rest through the Catch.
+            ' skips the rest through the Catch, which says so.
             er = CInt(Me.TextBox2.Text)
             es = CInt(Me.TextBox1.Text)
             et = CInt(Me.TextBox3.Text)
@@ -181,6 +180,8 @@ Partial Public Class Form1
             Me.RichTextBox1.Text = Me.RichTextBox1.Text & vbCrLf & "------"
             MsgBox("统计完毕，请截取战斗力比例")
         Catch
+            Me.Button1.Enabled = True
+            MsgBox("统计数据有误，请检查后重新统计")
         End Try
     End Sub
 
@@ -218,6 +219,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub ft(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim html As String
+        If Me.WebBrowser2.Document.GetElementsByTagName("p").Count = 0 Then Exit Sub
         html = Me.WebBrowser2.Document.GetElementsByTagName("p")(0).InnerHtml
         If InStr(html, "对 局") > 0 Then
             html = Me.WebBrowser2.Document.GetElementsByTagName("p")(0).InnerHtml
@@ -226,9 +228,10 @@ Partial Public Class Form1
             Dim temp, value As String
             Dim cells As MatchCollection
             ' Cells are taken by position, so indexes 9 to 18 depend on the page's table order.
-            ' Fewer than 19 matches throws, and this method has no Try.
+            ' A page with fewer than 19 cells is left as it is.
             Dim cellRegex As New Regex("<td[^\>]+>(?!<)\s*([^\t\f]*?)\s*?(?=<)")
             cells = cellRegex.Matches(html.ToString)
+            If cells.Count < 19 Then Exit Sub
             temp = Replace(cells(9).Value, ">", String.Empty)
             value = Replace(temp, "<", String.Empty)
             Me.TextBox2.Text = value
@@ -347,9 +350,9 @@ Partial Public Class Form1
                             Dim rowRegex As New Regex("<tr>(?!<)\s*([^\t\f]*?)\s*?(?=<)")
                             Dim plainRows As MatchCollection
                             plainRows = rowRegex.Matches(html.ToString)
-                            ' Every match from both patterns is appended. Nothing skips a key
-                            ' already in dt_data, so a record that appears on another load is added
-                            ' again.
+                            ' Every match from both patterns goes to fr, which skips a record
+                            ' already in dt_data, so a record that appears on another load is not
+                            ' added again.
                             For index As Integer = 0 To loaderRows.Count - 1
                                 fr(loaderRows(index).Value)
                             Next
@@ -417,12 +420,13 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Builds one dt_data row: the key in column 0 and the first eight matches in columns 1 to 8. Fewer
-    ''' than eight matches throws before Rows.Add, so no partial row is added.
+    ''' Builds one dt_data row: the key in column 0 and the first eight matches in columns 1 to 8. A
+    ''' record with fewer than eight matches, or one already in dt_data, adds no row.
     ''' </summary>
     Private Sub fr(ByVal record As String)
         Dim typeRegex As New Regex("\b(\d+)\b")
         Dim values As MatchCollection = typeRegex.Matches(record)
+        If values.Count < 8 Then Exit Sub
         Dim row As DataRow = dt_data.NewRow
         row(0) = GetMidStr(record, "</strong></h4>", "（")
         ' When the text between the markers is empty, a fixed key is chosen from markup fragments.
@@ -446,6 +450,9 @@ Partial Public Class Form1
         row(6) = Int(values(5).Value)
         row(7) = Int(values(6).Value)
         row(8) = Int(values(7).Value)
+        For Each existing As DataRow In dt_data.Rows
+            If existing.ItemArray.SequenceEqual(row.ItemArray) Then Exit Sub
+        Next
         dt_data.Rows.Add(row)
     End Sub
 

@@ -73,10 +73,9 @@ Partial Public Class Form1
                             ' and cell 8 twice. For example, with 1 in cell 2, zeros in cells 3 to
                             ' 7 and 2 in cell 8, the score is 3 + 4 = 7.
                             score = CInt((Convert.ToDecimal(DataGridView_1.Rows(i).Cells(2).Value) * 3 + Convert.ToDecimal(DataGridView_1.Rows(i).Cells(3).Value) + Convert.ToDecimal(DataGridView_1.Rows(i).Cells(4).Value) + Convert.ToDecimal(DataGridView_1.Rows(i).Cells(5).Value) + Convert.ToDecimal(DataGridView_1.Rows(i).Cells(6).Value) + Convert.ToDecimal(DataGridView_1.Rows(i).Cells(7).Value) + Convert.ToDecimal(DataGridView_1.Rows(i).Cells(8).Value) * 2))
-                            If score <> 0 Then
-                                ' A score of 7 with 4 in cell 1 gives 1.75. Cell 1 must be nonzero
-                                ' here, because decimal division by zero throws and the empty
-                                ' Catch then ends the handler.
+                            If score <> 0 AndAlso Convert.ToDecimal(DataGridView_1.Rows(i).Cells(1).Value) <> 0 Then
+                                ' A score of 7 with 4 in cell 1 gives 1.75. A zero in cell 1 leaves
+                                ' the cell blank, and the loop below makes it 0.
                                 DataGridView_1.Rows(i).Cells(10).Value = Math.Round(score / Convert.ToDecimal(DataGridView_1.Rows(i).Cells(1).Value), 2)
                             End If
                         Next
