@@ -90,8 +90,8 @@ Partial Class Form1
         Me.ComboBox1.Name = "ComboBox1"
         Me.ComboBox1.SetBounds(80, 70, 80, 20)
         Me.TabPage5.Controls.Add(Me.ComboBox1)
-        Me.Button1 = Command(Me.TabPage5, "Button1", "统计", 170, 68, AddressOf fs)
-        Me.Button4 = Command(Me.TabPage5, "Button4", "复制截图", 260, 68, AddressOf fu)
+        Me.Button1 = Command(Me.TabPage5, "Button1", "统计", 170, 68, AddressOf BuildStatsReport)
+        Me.Button4 = Command(Me.TabPage5, "Button4", "复制截图", 260, 68, AddressOf CopyStatsReport)
         Me.Button2 = Command(Me.TabPage5, "Button2", "Button2", 350, 68, Nothing)
         Me.Button3 = Command(Me.TabPage5, "Button3", "Button3", 440, 68, Nothing)
         Me.LinkLabel1 = New System.Windows.Forms.LinkLabel()
@@ -113,9 +113,9 @@ Partial Class Form1
         Me.RichTextBox1.SetBounds(10, 130, 400, 220)
         Me.TabPage5.Controls.Add(Me.RichTextBox1)
         Me.WebBrowser2 = Browser(Me.TabPage5, "WebBrowser2", 10, 360, 195, 230)
-        AddHandler Me.WebBrowser2.DocumentCompleted, AddressOf ft
+        AddHandler Me.WebBrowser2.DocumentCompleted, AddressOf OnCareerPageLoaded
         Me.WebBrowser3 = Browser(Me.TabPage5, "WebBrowser3", 215, 360, 195, 230)
-        AddHandler Me.WebBrowser3.DocumentCompleted, AddressOf fv
+        AddHandler Me.WebBrowser3.DocumentCompleted, AddressOf OnRecordsPageLoaded
         Me.查看手腕耐久ToolStripMenuItem.Name = "查看手腕耐久ToolStripMenuItem"
         Me.查看手腕耐久ToolStripMenuItem.Text = "查看手腕耐久"
         AddHandler Me.查看手腕耐久ToolStripMenuItem.Click, AddressOf 查看手腕耐久ToolStripMenuItem_Click
@@ -138,8 +138,8 @@ Partial Class Form1
         Me.状态标签 = Caption(Me.TabPage6, "状态标签", "", 330, 10)
         Me.状态标签.Width = 300
         Me.WebBrowser1 = Browser(Me.TabPage6, "WebBrowser1", 10, 40, 470, 550)
-        AddHandler Me.WebBrowser1.DocumentCompleted, AddressOf fq
-        AddHandler Me.WebBrowser1.ProgressChanged, AddressOf fq
+        AddHandler Me.WebBrowser1.DocumentCompleted, AddressOf OnLoginPageLoaded
+        AddHandler Me.WebBrowser1.ProgressChanged, AddressOf OnLoginPageProgress
         Me.打开 = Browser(Me.TabPage6, "打开", 490, 40, 470, 550)
         Me.TabPage6.Name = "TabPage6"
         Me.TabPage6.Text = "登录"

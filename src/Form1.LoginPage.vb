@@ -4,15 +4,15 @@ Imports _11菜菜鉴定.DotaExcel
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 #Region "有关WebBrowser的函数部分"
-    Dim fb As Boolean
+    Dim fillingPage As Boolean
     ''' <summary>
     ''' 填写账号，然后点击登陆
     ''' </summary>
-    Private Sub fr() Handles MyBase.Load
+    Private Sub FillAccountAndLogin() Handles MyBase.Load
 
-        ' fb stays True while the page is being filled. This routine has no Try, so an exception
-        ' here leaves it True.
-        fb = True
+        ' fillingPage stays True while the page is being filled. This routine has no Try, so an
+        ' exception here leaves it True.
+        fillingPage = True
 
         Dim s As String = WebBrowser1.DocumentText
 
@@ -44,12 +44,12 @@ Partial Public Class Form1
             ' marker was found.
             ProgressBar1.Value = CInt(ProgressBar1.Maximum * 0.2)
         End If
-        fb = False
+        fillingPage = False
     End Sub
     ''' <summary>
     ''' 处理进度条
     ''' </summary>
-    Private Sub fq(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserProgressChangedEventArgs)
+    Private Sub OnLoginPageProgress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserProgressChangedEventArgs)
 
         ProgressBar1.Visible = True
         If (e.CurrentProgress > 0 And e.MaximumProgress > 0) Then
@@ -77,9 +77,9 @@ Partial Public Class Form1
     ''' <summary>
     '''用户登录到完成
     ''' </summary>
-    Private Sub fs()
+    Private Sub FinishLogin()
 
-        fb = True
+        fillingPage = True
         For idx = 0 To WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Count - 1
 
             If WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275))(idx).OuterText = i.av(-1465090267) Then
@@ -94,10 +94,10 @@ Partial Public Class Form1
             ' so if the very first element matches, the bar is not changed.
             ProgressBar1.Value = CInt(ProgressBar1.Maximum * 0.7)
         Next
-        fb = False
+        fillingPage = False
 
     End Sub
-    Private Sub fq(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs)
+    Private Sub OnLoginPageLoaded(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs)
         ' Any exception is swallowed silently, which also skips the Navigate call.
         Try
             Dim reader As IO.StreamReader
@@ -129,10 +129,10 @@ Partial Public Class Form1
     ''' <summary>
     ''' 检测数据
     ''' </summary>
-    Private Function gs() As Double
-        Dim sum, avr As Double
+    Private Function FirstListAverage() As Double
+        Dim sum, count As Double
         sum = 0
-        avr = 0
+        count = 0
         For idx = 0 To DataGridView1.Rows.Count - 1
             ' Only rows whose first column shows one of the listed names are counted. Duplicate
             ' rows for the same name each add to both the sum and the count.
@@ -141,94 +141,94 @@ Partial Public Class Form1
                     ' Column 10 is added through implicit conversion, so a cell that cannot
                     ' convert to Double throws out of this function.
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090056)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090549)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090538)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090525)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090516)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090499)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090488)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090475)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090464)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090445)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090434)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090423)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090406)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090389)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090380)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090357)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090348)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090331)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090314)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090811)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090794)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090777)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090772)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090753)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090744)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090727)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090714)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090697)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
                 Case i.av(-1465090682)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
-                    avr = avr + 1
+                    count = count + 1
 
                 Case Else
             End Select
@@ -236,8 +236,7 @@ Partial Public Class Form1
         ' With no matching rows the count stays 0, so 0 / 0 gives NaN and NaN is returned.
         ' Rounding is to 2 places with the default to-even midpoint rule, e.g. a sum of 7 over 3
         ' rows gives 2.33.
-        avr = Math.Round(sum / avr, 2)
-        gs = avr
+        Return Math.Round(sum / count, 2)
     End Function
 #End Region
 End Class

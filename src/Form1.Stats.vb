@@ -5,44 +5,44 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' The nine counts read by fs. er divides every per-match figure.
+    ''' The nine counts read by BuildStatsReport. matchCount divides every per-match figure.
     ''' </summary>
-    Private er As Integer
-    Private es As Integer
-    Private et As Integer
-    Private eu As Integer
-    Private ev As Integer
-    Private ew As Integer
-    Private ex As Integer
-    Private ey As Integer
-    Private ez As Integer
-    Private fa As Integer
+    Private matchCount As Integer
+    Private count1 As Integer
+    Private count2 As Integer
+    Private count3 As Integer
+    Private count4 As Integer
+    Private count5 As Integer
+    Private count6 As Integer
+    Private count7 As Integer
+    Private count8 As Integer
+    Private power As Integer
     ''' <summary>
-    ''' Rows built by fr and shown in DataGridView1; gv clears it.
+    ''' Rows built by AddRecord and shown in DataGridView1; BeginRecordFetch clears it.
     ''' </summary>
     Private fc As DataTable
     ''' <summary>
-    ''' fu and fv clear one of these flags and set the next as counts grow. gv and the completion
-    ''' branch in fv clear them all.
+    ''' StepByRowCount and StepByCounter clear one of these flags and set the next as counts grow.
+    ''' BeginRecordFetch and the completion branch in OnRecordsPageLoaded clear them all.
     ''' </summary>
-    Private fd As Boolean
-    Private fe As Boolean
-    Private ff As Boolean
-    Private fg As Boolean
-    Private fh As Boolean
-    Private fi As Boolean
-    Private fj As Boolean
-    Private fk As Boolean
-    Private fl As Boolean
-    Private fm As Boolean
-    Private fn As Boolean
-    Private fo As Integer
+    Private step1 As Boolean
+    Private step2 As Boolean
+    Private step3 As Boolean
+    Private step4 As Boolean
+    Private step5 As Boolean
+    Private step6 As Boolean
+    Private step7 As Boolean
+    Private step8 As Boolean
+    Private step9 As Boolean
+    Private step10 As Boolean
+    Private step11 As Boolean
+    Private stepCounter As Integer
     ''' <summary>
-    ''' When True, gv keeps the fetched records and only reports that they are done.
+    ''' When True, BeginRecordFetch keeps the fetched records and only reports that they are done.
     ''' </summary>
-    Private fp As Boolean
+    Private recordsFetched As Boolean
 
-    Private Sub fs(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BuildStatsReport(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             ' Disabled first; the Catch enables it again so that the numbers can be corrected.
             Me.Button1.Enabled = False
@@ -55,42 +55,42 @@ Partial Public Class Form1
             Dim difficulty, winRate As Double
             ' CInt throws on empty or non-numeric text and rounds fractions. Any failure here
             ' skips the rest through the Catch, which says so.
-            er = CInt(Me.TextBox2.Text)
-            es = CInt(Me.TextBox1.Text)
-            et = CInt(Me.TextBox3.Text)
-            eu = CInt(Me.TextBox4.Text)
-            ev = CInt(Me.TextBox5.Text)
-            ew = CInt(Me.TextBox6.Text)
-            ex = CInt(Me.TextBox7.Text)
-            ey = CInt(Me.TextBox8.Text)
-            ez = CInt(Me.TextBox320.Text)
+            matchCount = CInt(Me.TextBox2.Text)
+            count1 = CInt(Me.TextBox1.Text)
+            count2 = CInt(Me.TextBox3.Text)
+            count3 = CInt(Me.TextBox4.Text)
+            count4 = CInt(Me.TextBox5.Text)
+            count5 = CInt(Me.TextBox6.Text)
+            count6 = CInt(Me.TextBox7.Text)
+            count7 = CInt(Me.TextBox8.Text)
+            count8 = CInt(Me.TextBox320.Text)
             ' An empty box counts as 0 and ranks "初级炮". Non-numeric text, such as the "系统已统计！"
-            ' that ft writes here, makes CInt throw, and the Catch ends the method before any
+            ' that OnCareerPageLoaded writes here, makes CInt throw, and the Catch ends the method before any
             ' summary is written.
             If Me.txtzhanlingzhi.Text = String.Empty Then
-                fa = 0
+                power = 0
             Else
-                fa = CInt(Me.txtzhanlingzhi.Text)
+                power = CInt(Me.txtzhanlingzhi.Text)
             End If
             ' This is only a warning; the calculation still runs.
-            If er < 30 Then
+            If matchCount < 30 Then
                 MsgBox("少于30把对战数据统计不能完全反应英雄实力！")
             End If
-            ' Weighted per-match score. For example, er=30, es=5, et to ex at 2 each, ey=3 and
-            ' ez=4 give (15+10+6+2)/30 = 1.1, which is "困难". The division is floating point, so an
-            ' er of 0 gives Infinity or NaN here, not an exception.
-            difficulty = (es * 3 + et + eu + ev + ew + ex + ey * 2 + ez * 0.5) / er
+            ' Weighted per-match score. For example, matchCount=30, count1=5, count2 to count6 at 2
+            ' each, count7=3 and count8=4 give (15+10+6+2)/30 = 1.1, which is "困难". The division is
+            ' floating point, so a matchCount of 0 gives Infinity or NaN here, not an exception.
+            difficulty = (count1 * 3 + count2 + count3 + count4 + count5 + count6 + count7 * 2 + count8 * 0.5) / matchCount
             ' With the same numbers, (5+3)/30*100 = 26.667, which is "较强".
-            winRate = (es + ey) / er * 100
-            ' Shares of the seven counts. ez is left out, so the seven shares add up to 1. If all
+            winRate = (count1 + count7) / matchCount * 100
+            ' Shares of the seven counts. count8 is left out, so the seven shares add up to 1. If all
             ' seven counts are 0, every share is NaN.
-            rate1 = es / (es + et + eu + ev + ew + ex + ey)
-            rate2 = et / (es + et + eu + ev + ew + ex + ey)
-            rate3 = eu / (es + et + eu + ev + ew + ex + ey)
-            rate4 = ev / (es + et + eu + ev + ew + ex + ey)
-            rate5 = ew / (es + et + eu + ev + ew + ex + ey)
-            rate6 = ex / (es + et + eu + ev + ew + ex + ey)
-            rate7 = ey / (es + et + eu + ev + ew + ex + ey)
+            rate1 = count1 / (count1 + count2 + count3 + count4 + count5 + count6 + count7)
+            rate2 = count2 / (count1 + count2 + count3 + count4 + count5 + count6 + count7)
+            rate3 = count3 / (count1 + count2 + count3 + count4 + count5 + count6 + count7)
+            rate4 = count4 / (count1 + count2 + count3 + count4 + count5 + count6 + count7)
+            rate5 = count5 / (count1 + count2 + count3 + count4 + count5 + count6 + count7)
+            rate6 = count6 / (count1 + count2 + count3 + count4 + count5 + count6 + count7)
+            rate7 = count7 / (count1 + count2 + count3 + count4 + count5 + count6 + count7)
             ' Cases test the unrounded value and leave gaps, so a difficulty such as 1.505 or
             ' 2.205 matches no case and keeps the default "中".
             Select Case difficulty
@@ -147,7 +147,7 @@ Partial Public Class Form1
             ElseIf rate7 = maxRate Then
                 tactic = "节奏流"
             End If
-            Select Case fa
+            Select Case power
                 Case Is < 1200
                     rank = "初级炮"
                 Case 1200 To 1399
@@ -172,7 +172,7 @@ Partial Public Class Form1
             difficulty = Math.Round(difficulty, 3)
             winRate = Math.Round(winRate, 3)
             ' Str puts a leading space before non-negative numbers, giving "统计 1500战斗力".
-            Me.RichTextBox1.Text = "----" & Me.TextBox10.Text & "的英雄数据统计" & Str(fa) & "战斗力----" & rank
+            Me.RichTextBox1.Text = "----" & Me.TextBox10.Text & "的英雄数据统计" & Str(power) & "战斗力----" & rank
             Me.RichTextBox1.Text = Me.RichTextBox1.Text & "------------------------------英雄个性：" & rank & "------------------------------"
             Me.RichTextBox1.Text = Me.RichTextBox1.Text & vbCrLf & "●" & Me.TextBox10.Text & "的英雄难度为：" & Str(difficulty) & "------（难度级别：" & difficultyLevel
             Me.RichTextBox1.Text = Me.RichTextBox1.Text & vbCrLf & "●" & Me.TextBox10.Text & "的英雄胜率为：" & Str(winRate) & "------（胜率等级：" & winLevel
@@ -185,26 +185,26 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub gv()
+    Private Sub BeginRecordFetch()
         Try
-            If fp = False Then
+            If recordsFetched = False Then
                 Me.Label16.Text = "正在获取" & Me.TextBox10.Text & "的全部战绩请稍后......"
-                ' Clearing dt_data drops a previous player's rows, so the grid counts in fv start from
-                ' this fetch.
+                ' Clearing dt_data drops a previous player's rows, so the grid counts in
+                ' OnRecordsPageLoaded start from this fetch.
                 dt_data.Clear()
-                fo = 0
+                stepCounter = 0
                 '计数器清零模块
-                fd = False
-                fe = False
-                ff = False
-                fg = False
-                fh = False
-                fi = False
-                fj = False
-                fk = False
-                fl = False
-                fm = False
-                fn = False
+                step1 = False
+                step2 = False
+                step3 = False
+                step4 = False
+                step5 = False
+                step6 = False
+                step7 = False
+                step8 = False
+                step9 = False
+                step10 = False
+                step11 = False
                 Me.Button2.Enabled = True
             Else
                 MsgBox(Me.TextBox10.Text & "的全部战绩已获取，下一步计算战力即可")
@@ -217,7 +217,7 @@ Partial Public Class Form1
     ''' Reads the first &lt;p&gt; of WebBrowser2. The "对 局" page fills the statistic boxes, and the
     ''' "对局记录" page reads the page count and clicks "末页".
     ''' </summary>
-    Private Sub ft(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnCareerPageLoaded(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim html As String
         If Me.WebBrowser2.Document.GetElementsByTagName("p").Count = 0 Then Exit Sub
         html = Me.WebBrowser2.Document.GetElementsByTagName("p")(0).InnerHtml
@@ -270,7 +270,7 @@ Partial Public Class Form1
                 Me.RichTextBox1.Text = "----正在获取" & Me.TextBox10.Text & "的英雄数据统计---战斗力----"
                 Me.Button1.Enabled = False
             Else
-                fs()
+                FinishLogin()
             End If
         End If
         If InStr(html, "对局记录") > 0 Then
@@ -288,7 +288,7 @@ Partial Public Class Form1
                     Exit For
                 End If
             Next
-            gv()
+            BeginRecordFetch()
             If GetMidStr(html, startText, endText) <> String.Empty Then
                 Me.RichTextBox1.Text = "----正在获取" & Me.TextBox10.Text & "的战绩，已完成页！"
                 Me.Button1.Enabled = False
@@ -296,7 +296,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub fu(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CopyStatsReport(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Passing True keeps the text on the clipboard after the program exits. The message shows
         ' only if reading it back gives the same text.
         Clipboard.SetDataObject(Me.RichTextBox1.Text, True)
@@ -309,7 +309,7 @@ Partial Public Class Form1
     ''' Appends parsed records from each WebBrowser3 page to dt_data until the grid holds as many records
     ''' as the page has iss-trigger links.
     ''' </summary>
-    Private Sub fv(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnRecordsPageLoaded(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             Dim html As String
             html = Me.WebBrowser3.Document.GetElementsByTagName("p")(0).InnerHtml
@@ -323,17 +323,17 @@ Partial Public Class Form1
                         Me.Button2.Enabled = False
                         Me.Label16.Text = "----已获取" & Me.TextBox10.Text & "的全部对局记录。"
                         Me.ProgressBar1.Value = Me.ProgressBar1.Maximum
-                        fd = False
-                        fe = False
-                        ff = False
-                        fg = False
-                        fh = False
-                        fi = False
-                        fj = False
-                        fk = False
-                        fl = False
-                        fm = False
-                        fn = False
+                        step1 = False
+                        step2 = False
+                        step3 = False
+                        step4 = False
+                        step5 = False
+                        step6 = False
+                        step7 = False
+                        step8 = False
+                        step9 = False
+                        step10 = False
+                        step11 = False
                         Dim index As Integer
                         For index = 0 To Me.WebBrowser3.Document.GetElementsByTagName("span").Count - 1
                             If Me.WebBrowser3.Document.GetElementsByTagName("span")(index).OuterText = "对 局" Then
@@ -350,21 +350,21 @@ Partial Public Class Form1
                             Dim rowRegex As New Regex("<tr>(?!<)\s*([^\t\f]*?)\s*?(?=<)")
                             Dim plainRows As MatchCollection
                             plainRows = rowRegex.Matches(html.ToString)
-                            ' Every match from both patterns goes to fr, which skips a record
+                            ' Every match from both patterns goes to AddRecord, which skips a record
                             ' already in dt_data, so a record that appears on another load is not
                             ' added again.
                             For index As Integer = 0 To loaderRows.Count - 1
-                                fr(loaderRows(index).Value)
+                                AddRecord(loaderRows(index).Value)
                             Next
                             For index As Integer = 0 To plainRows.Count - 1
-                                fr(plainRows(index).Value)
+                                AddRecord(plainRows(index).Value)
                             Next
                             Me.DataGridView1.DataSource = dt_data
-                            ' Columns 1 to 8 must exist once fc is bound.
+                            ' Columns 1 to 8 must exist once dt_data is bound.
                             For index As Integer = 1 To 8
                                 Me.DataGridView1.Columns(index).Width = 60
                             Next
-                            fu()
+                            StepByRowCount()
                             Me.ProgressBar1.Maximum = triggers.Count
                             Me.ProgressBar1.Value = Me.DataGridView1.Rows.Count - 1
                             ' triggers.Count is above 0 in this branch. For example, 20 records of
@@ -395,7 +395,7 @@ Partial Public Class Form1
     ''' Writes the second unit-type match into column 9 of every grid row whose column 0 equals the
     ''' record's key. The record needs at least two matches.
     ''' </summary>
-    Private Sub fq(ByVal record As String)
+    Private Sub WriteRecordType(ByVal record As String)
         Dim typeRegex As New Regex("(戟兵|弓兵|骑兵|术士)")
         Dim values As MatchCollection = typeRegex.Matches(record)
         Dim key As String
@@ -423,9 +423,9 @@ Partial Public Class Form1
     ''' Builds one dt_data row: the key in column 0 and the first eight matches in columns 1 to 8. A
     ''' record with fewer than eight matches, or one already in dt_data, adds no row.
     ''' </summary>
-    Private Sub fr(ByVal record As String)
-        Dim typeRegex As New Regex("\b(\d+)\b")
-        Dim values As MatchCollection = typeRegex.Matches(record)
+    Private Sub AddRecord(ByVal record As String)
+        Dim numberRegex As New Regex("\b(\d+)\b")
+        Dim values As MatchCollection = numberRegex.Matches(record)
         If values.Count < 8 Then Exit Sub
         Dim row As DataRow = dt_data.NewRow
         row(0) = GetMidStr(record, "</strong></h4>", "（")
@@ -458,104 +458,104 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Acts only at exact counts 0, 10, … 100 of grid rows less one. Each step clears the previous
-    ''' flag, sets the next and calls fw. Any other count, including one that jumps past a multiple
-    ''' of ten, changes nothing.
+    ''' flag, sets the next and calls ClickTargetElement. Any other count, including one that jumps
+    ''' past a multiple of ten, changes nothing.
     ''' </summary>
-    Private Sub fu()
+    Private Sub StepByRowCount()
         Select Case Me.DataGridView1.Rows.Count - 1
             Case 0
                 ClickTargetElement()
             Case 10
-                fd = False
-                fe = True
+                step1 = False
+                step2 = True
                 ClickTargetElement()
             Case 20
-                fe = False
-                ff = True
+                step2 = False
+                step3 = True
                 ClickTargetElement()
             Case 30
-                ff = False
-                fg = True
+                step3 = False
+                step4 = True
                 ClickTargetElement()
             Case 40
-                fg = False
-                fh = True
+                step4 = False
+                step5 = True
                 ClickTargetElement()
             Case 50
-                fh = False
-                fi = True
+                step5 = False
+                step6 = True
                 ClickTargetElement()
             Case 60
-                fi = False
-                fj = True
+                step6 = False
+                step7 = True
                 ClickTargetElement()
             Case 70
-                fj = False
-                fk = True
+                step7 = False
+                step8 = True
                 ClickTargetElement()
             Case 80
-                fk = False
-                fl = True
+                step8 = False
+                step9 = True
                 ClickTargetElement()
             Case 90
-                fl = False
-                fm = True
+                step9 = False
+                step10 = True
                 ClickTargetElement()
             Case 100
-                fm = False
-                fn = True
+                step10 = False
+                step11 = True
                 ClickTargetElement()
         End Select
     End Sub
 
     ''' <summary>
-    ''' Same steps keyed by fo in bands of ten. 0 sets fd, 1 to 10 already moves to fe, and values
-    ''' below 0 or above 100 do nothing.
+    ''' Same steps keyed by stepCounter in bands of ten. 0 sets step1, 1 to 10 already moves to step2,
+    ''' and values below 0 or above 100 do nothing.
     ''' </summary>
-    Private Sub fv()
-        Select Case fo
+    Private Sub StepByCounter()
+        Select Case stepCounter
             Case 0
-                fd = True
+                step1 = True
                 ClickTargetElement()
             Case 1 To 10
-                fd = False
-                fe = True
+                step1 = False
+                step2 = True
                 ClickTargetElement()
             Case 11 To 20
-                fe = False
-                ff = True
+                step2 = False
+                step3 = True
                 ClickTargetElement()
             Case 21 To 30
-                ff = False
-                fg = True
+                step3 = False
+                step4 = True
                 ClickTargetElement()
             Case 31 To 40
-                fg = False
-                fh = True
+                step4 = False
+                step5 = True
                 ClickTargetElement()
             Case 41 To 50
-                fh = False
-                fi = True
+                step5 = False
+                step6 = True
                 ClickTargetElement()
             Case 51 To 60
-                fi = False
-                fj = True
+                step6 = False
+                step7 = True
                 ClickTargetElement()
             Case 61 To 70
-                fj = False
-                fk = True
+                step7 = False
+                step8 = True
                 ClickTargetElement()
             Case 71 To 80
-                fk = False
-                fl = True
+                step8 = False
+                step9 = True
                 ClickTargetElement()
             Case 81 To 90
-                fl = False
-                fm = True
+                step9 = False
+                step10 = True
                 ClickTargetElement()
             Case 91 To 100
-                fm = False
-                fn = True
+                step10 = False
+                step11 = True
                 ClickTargetElement()
         End Select
     End Sub

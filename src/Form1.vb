@@ -70,9 +70,9 @@ Partial Public Class Form1
 	Friend WithEvents Button5 As System.Windows.Forms.Button
 	Friend WithEvents Button6 As System.Windows.Forms.Button
 
-	Public Sub ExportToExcel(Hero As DataGridView)
+	Public Sub ExportToExcel(grid As DataGridView)
 		' With no rows the method returns before starting Excel, so no empty workbook is opened.
-		If Hero.Rows.Count < 1 Then
+		If grid.Rows.Count < 1 Then
 			Return
 		End If
 
@@ -83,16 +83,16 @@ Partial Public Class Form1
 		exApp.Visible = True
 
 
-		For i As Integer = 0 To Hero.ColumnCount - 1
+		For i As Integer = 0 To grid.ColumnCount - 1
 			' Excel cells are 1-based, so grid column i goes to sheet column i + 1.
-			exApp.Cells(1, i + 1) = Hero.Columns(i).HeaderText
+			exApp.Cells(1, i + 1) = grid.Columns(i).HeaderText
 		Next
 
-		For i As Integer = 0 To Hero.Rows.Count - 1
-			For j As Integer = 0 To Hero.Columns.Count - 1
-				' DataGridView indexes as (column, row), so Hero(j, i) is column j of row i; data
+		For i As Integer = 0 To grid.Rows.Count - 1
+			For j As Integer = 0 To grid.Columns.Count - 1
+				' DataGridView indexes as (column, row), so grid(j, i) is column j of row i; data
 				' starts in sheet row 2 because row 1 holds the headers.
-				exApp.Cells(i + 2, j + 1).Value = Hero(j, i).Value
+				exApp.Cells(i + 2, j + 1).Value = grid(j, i).Value
 			Next
 		Next
 

@@ -107,8 +107,8 @@ Public Class JobTests
     <Fact>
     Public Sub RecordBecomesARowOfTheGrid()
         WithForm(Sub(form)
-                     Run(form, "fr", "<tr iss-loader x></strong></h4>甲（ 12 3 4 5 6 7 8 9")
-                     Run(form, "fr", "<tr iss-loader x></strong></h4>甲（ 12 3 4 5 6 7 8 9")
+                     Run(form, "AddRecord", "<tr iss-loader x></strong></h4>甲（ 12 3 4 5 6 7 8 9")
+                     Run(form, "AddRecord", "<tr iss-loader x></strong></h4>甲（ 12 3 4 5 6 7 8 9")
                      Assert.Equal(1, Table(form, "dt_data").Rows.Count)
                      Assert.Equal(New Object() {"甲", 12, 3, 4, 5, 6, 7, 8, 9, DBNull.Value, DBNull.Value}, Table(form, "dt_data").Rows(0).ItemArray)
                  End Sub)
