@@ -1,15 +1,9 @@
 ' Stand-in for the program's hidden string table, which is not part of this source: each key
 ' gives a placeholder made from the key itself, so distinct keys give distinct texts.
 Namespace DotaExcel
-    Public Class i
-        Public Shared Function av(key As Integer) As String
-            Return "[" & key & "]"
-        End Function
-    End Class
-
     Public Class StringTable
         Public Shared Function GetText(key As Integer) As String
-            Return i.av(key)
+            Return "[" & key & "]"
         End Function
     End Class
 End Namespace

@@ -16,79 +16,79 @@ Partial Public Class Form1
             If step1 = True Then
                 ' The upper bound is read once when the loop starts. The collection is fetched
                 ' again on each pass, but the method leaves right after a click.
-                For m As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Count - 1
-                    If WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(m).GetAttribute(i.av(-1465094586)) = i.av(-1465094579) Then
-                        WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(m).InvokeMember(i.av(-1465093903))
+                For m As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Count - 1
+                    If WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(m).GetAttribute(StringTable.GetText(-1465094586)) = StringTable.GetText(-1465094579) Then
+                        WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(m).InvokeMember(StringTable.GetText(-1465093903))
                         Exit Sub
                     End If
                 Next
             ElseIf step2 = True Then
-                For k As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Count - 1
-                    If WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(k).OuterText = i.av(-1465094445) Then
-                        WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(k).InvokeMember(i.av(-1465093903))
+                For k As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Count - 1
+                    If WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(k).OuterText = StringTable.GetText(-1465094445) Then
+                        WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(k).InvokeMember(StringTable.GetText(-1465093903))
                         Exit Sub
                     End If
                 Next
             ElseIf step3 = True Then
-                For k As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Count - 1
-                    If WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(k).OuterText = i.av(-1465094437) Then
-                        WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(k).InvokeMember(i.av(-1465093903))
+                For k As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Count - 1
+                    If WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(k).OuterText = StringTable.GetText(-1465094437) Then
+                        WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(k).InvokeMember(StringTable.GetText(-1465093903))
                         Exit Sub
                     End If
                 Next
             ElseIf step4 = True Then
-                For k As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Count - 1
-                    If WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(k).OuterText = i.av(-1465094429) Then
-                        WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(k).InvokeMember(i.av(-1465093903))
+                For k As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Count - 1
+                    If WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(k).OuterText = StringTable.GetText(-1465094429) Then
+                        WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(k).InvokeMember(StringTable.GetText(-1465093903))
                         Exit Sub
                     End If
                 Next
             ElseIf step5 = True Then
-                For k As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Count - 1
-                    If WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(k).OuterText = i.av(-1465094421) Then
-                        WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(k).InvokeMember(i.av(-1465093903))
+                For k As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Count - 1
+                    If WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(k).OuterText = StringTable.GetText(-1465094421) Then
+                        WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(k).InvokeMember(StringTable.GetText(-1465093903))
                         Exit Sub
                     End If
                 Next
             ElseIf step6 = True Then
-                For k As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Count - 1
-                    If WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(k).OuterText = i.av(-1465094413) Then
-                        WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(k).InvokeMember(i.av(-1465093903))
+                For k As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Count - 1
+                    If WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(k).OuterText = StringTable.GetText(-1465094413) Then
+                        WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(k).InvokeMember(StringTable.GetText(-1465093903))
                         Exit Sub
                     End If
                 Next
             ElseIf step7 = True Then
-                For k As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Count - 1
-                    If WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(k).OuterText = i.av(-1465094405) Then
-                        WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(k).InvokeMember(i.av(-1465093903))
+                For k As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Count - 1
+                    If WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(k).OuterText = StringTable.GetText(-1465094405) Then
+                        WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(k).InvokeMember(StringTable.GetText(-1465093903))
                         Exit Sub
                     End If
                 Next
             ElseIf step8 = True Then
-                For k As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Count - 1
-                    If WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(k).OuterText = i.av(-1465094909) Then
-                        WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(k).InvokeMember(i.av(-1465093903))
+                For k As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Count - 1
+                    If WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(k).OuterText = StringTable.GetText(-1465094909) Then
+                        WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(k).InvokeMember(StringTable.GetText(-1465093903))
                         Exit Sub
                     End If
                 Next
             ElseIf step9 = True Then
-                For k As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Count - 1
-                    If WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(k).OuterText = i.av(-1465094901) Then
-                        WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(k).InvokeMember(i.av(-1465093903))
+                For k As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Count - 1
+                    If WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(k).OuterText = StringTable.GetText(-1465094901) Then
+                        WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(k).InvokeMember(StringTable.GetText(-1465093903))
                         Exit Sub
                     End If
                 Next
             ElseIf step10 = True Then
-                For k As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Count - 1
-                    If WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(k).OuterText = i.av(-1465094893) Then
-                        WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(k).InvokeMember(i.av(-1465093903))
+                For k As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Count - 1
+                    If WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(k).OuterText = StringTable.GetText(-1465094893) Then
+                        WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(k).InvokeMember(StringTable.GetText(-1465093903))
                         Exit Sub
                     End If
                 Next
             ElseIf step11 = True Then
-                For k As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Count - 1
-                    If WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(k).OuterText = i.av(-1465094886) Then
-                        WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Item(k).InvokeMember(i.av(-1465093903))
+                For k As Integer = 0 To WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Count - 1
+                    If WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(k).OuterText = StringTable.GetText(-1465094886) Then
+                        WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Item(k).InvokeMember(StringTable.GetText(-1465093903))
                         ' Exit For ends the method here as well, since nothing follows the If
                         ' chain.
                         Exit For
@@ -216,11 +216,11 @@ Partial Public Class Form1
 
         ' The first assignment replaces any earlier report and each later line appends to it. The
         ' pairs appear in the order columns 1, 9, then 10, followed by the summary.
-        RichTextBox1.Text = i.av(-1465097302) & ComboBox1.Text & i.av(-1465094879) & maxName1 & i.av(-1465094850) & minName1
-        RichTextBox1.Text = RichTextBox1.Text & i.av(-1465097713) & ComboBox1.Text & i.av(-1465094823) & maxName9 & i.av(-1465094800) & minName9
-        RichTextBox1.Text = RichTextBox1.Text & i.av(-1465097713) & ComboBox1.Text & i.av(-1465094771) & maxName10 & i.av(-1465094738) & minName10
-        RichTextBox1.Text = RichTextBox1.Text & i.av(-1465096365)
-        RichTextBox1.Text = RichTextBox1.Text & i.av(-1465097713) & ComboBox1.Text & i.av(-1465094709) & average1.ToString & i.av(-1465094664) & average2.ToString & i.av(-1465095135) & average3.ToString & i.av(-1465095102) & average4.ToString
+        RichTextBox1.Text = StringTable.GetText(-1465097302) & ComboBox1.Text & StringTable.GetText(-1465094879) & maxName1 & StringTable.GetText(-1465094850) & minName1
+        RichTextBox1.Text = RichTextBox1.Text & StringTable.GetText(-1465097713) & ComboBox1.Text & StringTable.GetText(-1465094823) & maxName9 & StringTable.GetText(-1465094800) & minName9
+        RichTextBox1.Text = RichTextBox1.Text & StringTable.GetText(-1465097713) & ComboBox1.Text & StringTable.GetText(-1465094771) & maxName10 & StringTable.GetText(-1465094738) & minName10
+        RichTextBox1.Text = RichTextBox1.Text & StringTable.GetText(-1465096365)
+        RichTextBox1.Text = RichTextBox1.Text & StringTable.GetText(-1465097713) & ComboBox1.Text & StringTable.GetText(-1465094709) & average1.ToString & StringTable.GetText(-1465094664) & average2.ToString & StringTable.GetText(-1465095135) & average3.ToString & StringTable.GetText(-1465095102) & average4.ToString
     End Sub
     ''' <summary>
     ''' Exports whatever the grid currently holds, including any sorting or edits made in the grid.

@@ -18,24 +18,24 @@ Partial Public Class Form1
 
         ' Filling is attempted only when the page holds the marker text and an account name was
         ' entered.
-        If InStr(s, i.av(-1465093981)) > 0 And TextBoxUser.Text <> String.Empty Then
+        If InStr(s, StringTable.GetText(-1465093981)) > 0 And TextBoxUser.Text <> String.Empty Then
 
 
 
-            For idx = 0 To WebBrowser1.Document.GetElementsByTagName(i.av(-1465093972)).Count - 1
+            For idx = 0 To WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465093972)).Count - 1
 
                 ' Only the first matching element gets the account name; Exit For stops at it.
-                If WebBrowser1.Document.GetElementsByTagName(i.av(-1465093972))(idx).GetAttribute(i.av(-1465093960)) = i.av(-1465093941) Then
-                    WebBrowser1.Document.GetElementsByTagName(i.av(-1465093972))(idx).SetAttribute(i.av(-1465093993), TextBoxUser.Text)
+                If WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465093972))(idx).GetAttribute(StringTable.GetText(-1465093960)) = StringTable.GetText(-1465093941) Then
+                    WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465093972))(idx).SetAttribute(StringTable.GetText(-1465093993), TextBoxUser.Text)
                     Exit For
                 End If
             Next
 
-            For idx = 0 To WebBrowser1.Document.GetElementsByTagName(i.av(-1465093972)).Count - 1
+            For idx = 0 To WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465093972)).Count - 1
 
                 ' Only the first element with the matching attribute is clicked.
-                If WebBrowser1.Document.GetElementsByTagName(i.av(-1465093972))(idx).GetAttribute(i.av(-1465093922)) = i.av(-1465093914) Then
-                    WebBrowser1.Document.GetElementsByTagName(i.av(-1465093972))(idx).InvokeMember(i.av(-1465093903))
+                If WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465093972))(idx).GetAttribute(StringTable.GetText(-1465093922)) = StringTable.GetText(-1465093914) Then
+                    WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465093972))(idx).InvokeMember(StringTable.GetText(-1465093903))
                     Exit For
                 End If
 
@@ -69,9 +69,9 @@ Partial Public Class Form1
         ' A zero value shows the idle text; otherwise the value is shown divided by 10000, e.g.
         ' 5000 shows as 0.5.
         If ProgressBar1.Value = 0 Then
-            状态标签.Text = i.av(-1465093891)
+            状态标签.Text = StringTable.GetText(-1465093891)
         Else
-            状态标签.Text = i.av(-1465090294) + (ProgressBar1.Value / 10000).ToString + i.av(-1465090283)
+            状态标签.Text = StringTable.GetText(-1465090294) + (ProgressBar1.Value / 10000).ToString + StringTable.GetText(-1465090283)
         End If
     End Sub
     ''' <summary>
@@ -80,11 +80,11 @@ Partial Public Class Form1
     Private Sub FinishLogin()
 
         fillingPage = True
-        For idx = 0 To WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275)).Count - 1
+        For idx = 0 To WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275)).Count - 1
 
-            If WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275))(idx).OuterText = i.av(-1465090267) Then
+            If WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275))(idx).OuterText = StringTable.GetText(-1465090267) Then
 
-                WebBrowser1.Document.GetElementsByTagName(i.av(-1465090275))(idx).InvokeMember(i.av(-1465093903))
+                WebBrowser1.Document.GetElementsByTagName(StringTable.GetText(-1465090275))(idx).InvokeMember(StringTable.GetText(-1465093903))
 
                 Exit For
 
@@ -103,24 +103,24 @@ Partial Public Class Form1
             Dim reader As IO.StreamReader
             Dim html As String
 
-            reader = New IO.StreamReader(WebBrowser1.DocumentStream, System.Text.Encoding.GetEncoding(i.av(-1465090246)))
+            reader = New IO.StreamReader(WebBrowser1.DocumentStream, System.Text.Encoding.GetEncoding(StringTable.GetText(-1465090246)))
             html = reader.ReadToEnd
             reader.Close()
-            If InStr(html, i.av(-1465090234)) > 0 Then
+            If InStr(html, StringTable.GetText(-1465090234)) > 0 Then
 
-                Dim firstField As HtmlElement = WebBrowser1.Document.All(i.av(-1465090209))
-                Dim secondField As HtmlElement = WebBrowser1.Document.All(i.av(-1465090199))
-                Dim submitElement As HtmlElement = WebBrowser1.Document.All(i.av(-1465090177))
+                Dim firstField As HtmlElement = WebBrowser1.Document.All(StringTable.GetText(-1465090209))
+                Dim secondField As HtmlElement = WebBrowser1.Document.All(StringTable.GetText(-1465090199))
+                Dim submitElement As HtmlElement = WebBrowser1.Document.All(StringTable.GetText(-1465090177))
 
                 ' All three elements must exist before anything is filled, so a page missing one
                 ' is left untouched. Leaving here also skips the Navigate call below.
                 If firstField Is Nothing Then Exit Sub
                 If secondField Is Nothing Then Exit Sub
                 If submitElement Is Nothing Then Exit Sub
-                firstField.SetAttribute(i.av(-1465093993), i.av(-1465090168))
-                secondField.SetAttribute(i.av(-1465093993), i.av(-1465090151))
-                submitElement.InvokeMember(i.av(-1465093903))
-                TextBox22.Text = i.av(-1465090140)
+                firstField.SetAttribute(StringTable.GetText(-1465093993), StringTable.GetText(-1465090168))
+                secondField.SetAttribute(StringTable.GetText(-1465093993), StringTable.GetText(-1465090151))
+                submitElement.InvokeMember(StringTable.GetText(-1465093903))
+                TextBox22.Text = StringTable.GetText(-1465090140)
             End If
             打开.Navigate(WebBrowser1.Url.ToString)
         Catch ex As Exception
@@ -137,96 +137,96 @@ Partial Public Class Form1
             ' Only rows whose first column shows one of the listed names are counted. Duplicate
             ' rows for the same name each add to both the sum and the count.
             Select Case DataGridView1.Rows(idx).Cells(0).FormattedValue
-                Case i.av(-1465090065)
+                Case StringTable.GetText(-1465090065)
                     ' Column 10 is added through implicit conversion, so a cell that cannot
                     ' convert to Double throws out of this function.
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090056)
+                Case StringTable.GetText(-1465090056)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090549)
+                Case StringTable.GetText(-1465090549)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090538)
+                Case StringTable.GetText(-1465090538)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090525)
+                Case StringTable.GetText(-1465090525)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090516)
+                Case StringTable.GetText(-1465090516)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090499)
+                Case StringTable.GetText(-1465090499)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090488)
+                Case StringTable.GetText(-1465090488)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090475)
+                Case StringTable.GetText(-1465090475)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090464)
+                Case StringTable.GetText(-1465090464)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090445)
+                Case StringTable.GetText(-1465090445)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090434)
+                Case StringTable.GetText(-1465090434)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090423)
+                Case StringTable.GetText(-1465090423)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090406)
+                Case StringTable.GetText(-1465090406)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090389)
+                Case StringTable.GetText(-1465090389)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090380)
+                Case StringTable.GetText(-1465090380)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090357)
+                Case StringTable.GetText(-1465090357)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090348)
+                Case StringTable.GetText(-1465090348)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090331)
+                Case StringTable.GetText(-1465090331)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090314)
+                Case StringTable.GetText(-1465090314)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090811)
+                Case StringTable.GetText(-1465090811)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090794)
+                Case StringTable.GetText(-1465090794)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090777)
+                Case StringTable.GetText(-1465090777)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090772)
+                Case StringTable.GetText(-1465090772)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090753)
+                Case StringTable.GetText(-1465090753)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090744)
+                Case StringTable.GetText(-1465090744)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090727)
+                Case StringTable.GetText(-1465090727)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090714)
+                Case StringTable.GetText(-1465090714)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090697)
+                Case StringTable.GetText(-1465090697)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090682)
+                Case StringTable.GetText(-1465090682)
                     sum = sum + DataGridView1.Rows(idx).Cells(10).Value
                     count = count + 1
 

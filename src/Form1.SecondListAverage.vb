@@ -17,120 +17,120 @@ Partial Public Class Form1
             Select Case DataGridView1.Rows(row).Cells(0).FormattedValue
                 ' Only the first matching Case runs, so a row is counted at most once even if a
                 ' key appeared twice.
-                Case i.av(-1465090665)
+                Case StringTable.GetText(-1465090665)
                     ' The cell is converted to Double at run time, so text that is not a number
                     ' throws here.
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090656)
+                Case StringTable.GetText(-1465090656)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090639)
+                Case StringTable.GetText(-1465090639)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090538)
+                Case StringTable.GetText(-1465090538)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090622)
+                Case StringTable.GetText(-1465090622)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090605)
+                Case StringTable.GetText(-1465090605)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090596)
+                Case StringTable.GetText(-1465090596)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090579)
+                Case StringTable.GetText(-1465090579)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090562)
+                Case StringTable.GetText(-1465090562)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465091061)
+                Case StringTable.GetText(-1465091061)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465091046)
+                Case StringTable.GetText(-1465091046)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465091029)
+                Case StringTable.GetText(-1465091029)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465091020)
+                Case StringTable.GetText(-1465091020)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465091003)
+                Case StringTable.GetText(-1465091003)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090986)
+                Case StringTable.GetText(-1465090986)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090975)
+                Case StringTable.GetText(-1465090975)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090727)
+                Case StringTable.GetText(-1465090727)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090958)
+                Case StringTable.GetText(-1465090958)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090941)
+                Case StringTable.GetText(-1465090941)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090926)
+                Case StringTable.GetText(-1465090926)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090915)
+                Case StringTable.GetText(-1465090915)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090904)
+                Case StringTable.GetText(-1465090904)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090883)
+                Case StringTable.GetText(-1465090883)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090868)
+                Case StringTable.GetText(-1465090868)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090849)
+                Case StringTable.GetText(-1465090849)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090840)
+                Case StringTable.GetText(-1465090840)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465090823)
+                Case StringTable.GetText(-1465090823)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465091318)
+                Case StringTable.GetText(-1465091318)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465091301)
+                Case StringTable.GetText(-1465091301)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465091292)
+                Case StringTable.GetText(-1465091292)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465091279)
+                Case StringTable.GetText(-1465091279)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465091266)
+                Case StringTable.GetText(-1465091266)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465091253)
+                Case StringTable.GetText(-1465091253)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465091244)
+                Case StringTable.GetText(-1465091244)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465091227)
+                Case StringTable.GetText(-1465091227)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465091210)
+                Case StringTable.GetText(-1465091210)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465091189)
+                Case StringTable.GetText(-1465091189)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
-                Case i.av(-1465091184)
+                Case StringTable.GetText(-1465091184)
                     sum = sum + DataGridView1.Rows(row).Cells(10).Value
                     count = count + 1
             End Select

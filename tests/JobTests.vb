@@ -83,7 +83,7 @@ Public Class JobTests
                                     New Object() {"丙", 2, 0, 0, 0, 0, 0, 0, 0, 7, 0.5})
                      form.ComboBox1.Text = "英雄"
                      form.查看手腕耐久ToolStripMenuItem.PerformClick()
-                     Dim a = Function(key As Integer) i.av(key)
+                     Dim a = Function(key As Integer) StringTable.GetText(key)
                      Assert.Equal(a(-1465097302) & "英雄" & a(-1465094879) & "乙" & a(-1465094850) & "丙" &
                                   a(-1465097713) & "英雄" & a(-1465094823) & "丙" & a(-1465094800) & "甲" &
                                   a(-1465097713) & "英雄" & a(-1465094771) & "乙" & a(-1465094738) & "丙" & a(-1465096365) &
@@ -120,7 +120,7 @@ Public Class JobTests
                      form.TabControl1.SelectedTab = form.TabPage6
                      GetType(WebBrowser).GetMethod("OnProgressChanged", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form.WebBrowser1, {New WebBrowserProgressChangedEventArgs(5000, 10000)})
                      Assert.Equal(5000, form.ProgressBar1.Value)
-                     Assert.Equal(i.av(-1465090294) & "0.5" & i.av(-1465090283), form.状态标签.Text)
+                     Assert.Equal(StringTable.GetText(-1465090294) & "0.5" & StringTable.GetText(-1465090283), form.状态标签.Text)
                  End Sub)
     End Sub
 
