@@ -167,8 +167,7 @@ Partial Public Class Form1
         ' If no row matched, count is still 0 and the Double division 0/0 gives NaN instead of
         ' raising an error, so callers get NaN for an empty match set. Otherwise the mean is
         ' rounded to two places: a total of 25 over 3 rows returns 8.33.
-        total = Math.Round(total / count, 2)
-        Return total
+        Return Math.Round(total / count, 2)
     End Function
 
     Private Sub page_DownloadComplete(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -208,8 +208,7 @@ Partial Public Class Form1
         Next
         ' All four figures are computed before any text is written, so the report is only
         ' assembled once the calculations have finished.
-        Dim average1 As Double
-        average1 = FirstListAverage()
+        Dim average1 As Double = FirstListAverage()
         Dim average2 As Double = SecondListAverage()
         Dim average3 As Double = ThirdListAverage()
         Dim average4 As Double = getAVG()

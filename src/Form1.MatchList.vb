@@ -118,7 +118,7 @@ Partial Public Class Form1
                         ProgressBar_1.Value = loadedCount * 2
                         ' Str pads positive numbers with a leading space. For example, 5 rows of
                         ' 40 blocks give 0.25, shown as " 25%".
-                        Label_1.Text = "导入中" + Str(Math.Round(CDbl(loadedCount * 2) / CDbl(listMatches.Count), 3) * 100) + "%"
+                        Label_1.Text = "导入中" + Str(Math.Round(loadedCount * 2 / listMatches.Count, 3) * 100) + "%"
                     End If
                 Else
                     RichTextBox_3.Text = "没找到本期开奖内容"

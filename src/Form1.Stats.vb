@@ -18,10 +18,6 @@ Partial Public Class Form1
     Private count8 As Integer
     Private power As Integer
     ''' <summary>
-    ''' Rows built by AddRecord and shown in DataGridView1; BeginRecordFetch clears it.
-    ''' </summary>
-    Private fc As DataTable
-    ''' <summary>
     ''' StepByRowCount and StepByCounter clear one of these flags and set the next as counts grow.
     ''' BeginRecordFetch and the completion branch in OnRecordsPageLoaded clear them all.
     ''' </summary>
@@ -222,46 +218,24 @@ Partial Public Class Form1
         If Me.WebBrowser2.Document.GetElementsByTagName("p").Count = 0 Then Exit Sub
         html = Me.WebBrowser2.Document.GetElementsByTagName("p")(0).InnerHtml
         If InStr(html, "对 局") > 0 Then
-            html = Me.WebBrowser2.Document.GetElementsByTagName("p")(0).InnerHtml
             Me.ProgressBar1.Value = CInt(Me.ProgressBar1.Maximum * 0.3)
             Me.RichTextBox1.Text = "------正在获取" & Me.TextBox10.Text & "的个人生涯数据。------"
-            Dim temp, value As String
             Dim cells As MatchCollection
             ' Cells are taken by position, so indexes 9 to 18 depend on the page's table order.
             ' A page with fewer than 19 cells is left as it is.
             Dim cellRegex As New Regex("<td[^\>]+>(?!<)\s*([^\t\f]*?)\s*?(?=<)")
-            cells = cellRegex.Matches(html.ToString)
+            cells = cellRegex.Matches(html)
             If cells.Count < 19 Then Exit Sub
-            temp = Replace(cells(9).Value, ">", String.Empty)
-            value = Replace(temp, "<", String.Empty)
-            Me.TextBox2.Text = value
-            temp = Replace(cells(10).Value, ">", String.Empty)
-            value = Replace(temp, "<", String.Empty)
-            Me.TextBox320.Text = value
-            temp = Replace(cells(11).Value, ">", String.Empty)
-            value = Replace(temp, "<", String.Empty)
-            Me.TextBox9.Text = value
-            temp = Replace(cells(12).Value, ">", String.Empty)
-            value = Replace(temp, "<", String.Empty)
-            Me.TextBox1.Text = value
-            temp = Replace(cells(13).Value, ">", String.Empty)
-            value = Replace(temp, "<", String.Empty)
-            Me.TextBox3.Text = value
-            temp = Replace(cells(14).Value, ">", String.Empty)
-            value = Replace(temp, "<", String.Empty)
-            Me.TextBox4.Text = value
-            temp = Replace(cells(15).Value, ">", String.Empty)
-            value = Replace(temp, "<", String.Empty)
-            Me.TextBox5.Text = value
-            temp = Replace(cells(16).Value, ">", String.Empty)
-            value = Replace(temp, "<", String.Empty)
-            Me.TextBox6.Text = value
-            temp = Replace(cells(17).Value, ">", String.Empty)
-            value = Replace(temp, "<", String.Empty)
-            Me.TextBox7.Text = value
-            temp = Replace(cells(18).Value, ">", String.Empty)
-            value = Replace(temp, "<", String.Empty)
-            Me.TextBox8.Text = value
+            Me.TextBox2.Text = Replace(Replace(cells(9).Value, ">", String.Empty), "<", String.Empty)
+            Me.TextBox320.Text = Replace(Replace(cells(10).Value, ">", String.Empty), "<", String.Empty)
+            Me.TextBox9.Text = Replace(Replace(cells(11).Value, ">", String.Empty), "<", String.Empty)
+            Me.TextBox1.Text = Replace(Replace(cells(12).Value, ">", String.Empty), "<", String.Empty)
+            Me.TextBox3.Text = Replace(Replace(cells(13).Value, ">", String.Empty), "<", String.Empty)
+            Me.TextBox4.Text = Replace(Replace(cells(14).Value, ">", String.Empty), "<", String.Empty)
+            Me.TextBox5.Text = Replace(Replace(cells(15).Value, ">", String.Empty), "<", String.Empty)
+            Me.TextBox6.Text = Replace(Replace(cells(16).Value, ">", String.Empty), "<", String.Empty)
+            Me.TextBox7.Text = Replace(Replace(cells(17).Value, ">", String.Empty), "<", String.Empty)
+            Me.TextBox8.Text = Replace(Replace(cells(18).Value, ">", String.Empty), "<", String.Empty)
             Me.ProgressBar1.Value = CInt(Me.ProgressBar1.Maximum * 0.5)
             ' When the page contains "战斗力指数", the box gets a status text instead of a number and
             ' Button1 is disabled.
@@ -317,7 +291,7 @@ Partial Public Class Form1
                 If InStr(html, "读入个人游戏中保存的录像") > 0 Or InStr(html, "移动到第") > 0 Then
                     Dim triggers As MatchCollection
                     Dim triggerRegex As New Regex("<a iss-trigger[^\>]+>(?!<)\s*([^\t\f]*?)\s*?(?=<)")
-                    triggers = triggerRegex.Matches(html.ToString)
+                    triggers = triggerRegex.Matches(html)
                     ' Completion needs grid rows less one to equal the link count exactly.
                     If Me.DataGridView1.Rows.Count - 1 = triggers.Count Then
                         Me.Button2.Enabled = False
@@ -346,10 +320,10 @@ Partial Public Class Form1
                         If triggers.Count > 0 Then
                             Dim loaderRegex As New Regex("<tr iss-loader[^\>]+>(?!<)\s*([^\t\f]*?)\s*?(?=<)")
                             Dim loaderRows As MatchCollection
-                            loaderRows = loaderRegex.Matches(html.ToString)
+                            loaderRows = loaderRegex.Matches(html)
                             Dim rowRegex As New Regex("<tr>(?!<)\s*([^\t\f]*?)\s*?(?=<)")
                             Dim plainRows As MatchCollection
-                            plainRows = rowRegex.Matches(html.ToString)
+                            plainRows = rowRegex.Matches(html)
                             ' Every match from both patterns goes to AddRecord, which skips a record
                             ' already in dt_data, so a record that appears on another load is not
                             ' added again.
@@ -399,7 +373,6 @@ Partial Public Class Form1
         Dim typeRegex As New Regex("(戟兵|弓兵|骑兵|术士)")
         Dim values As MatchCollection = typeRegex.Matches(record)
         Dim key As String
-        Dim row As DataRow = dt_data.NewRow
         key = GetMidStr(record, "</strong></h4>", "（")
         If key = String.Empty Then
             If InStr(record, "px;width:16px") > 0 Then
